@@ -357,7 +357,7 @@ Partial Friend Module basStrucCode
                     If strucRdStruSect(i + iPos).iYnId > 0 Then
                         ' A non-empty result is read as a reference and a description separated by
                         ' ";". An empty result clears both.
-                        sYnInfo = basFrmTran.sYnRefDescr(0, strucRdStruSect(i + iPos).iYnId, cn)
+                        sYnInfo = basFrmTran.get_sYnRefDescr(0, strucRdStruSect(i + iPos).iYnId, cn)
                         If sYnInfo <> "" Then
                             aryYn = Split(sYnInfo, ";")
                             strucRdStruSect(i + iPos).sYnRef = aryYn(0)

@@ -304,7 +304,7 @@ struc_TmCalcOpt_iItemPos_Complete:
             If strucRtStruDtlEdt_SzInfo(iTemp_A).sStruRef <> "" Then
                 strucRtStruDtlEdt_SzInfo(iTemp_A).iMachNum = sTemp_SzInfo2(3)
                 strucRtStruDtlEdt_SzInfo(iTemp_A).iRtStruID = _
-                            iRtStru("D", _
+                            get_iRtStru("D", _
                                     strucRtStruDtlEdt_SzInfo(iTemp_A).sStruRef, _
                                     strucRtStruDtlEdt_SzInfo(iTemp_A).iMachNum, _
                                     sDvn, _

@@ -11,20 +11,6 @@ Imports System.Data.OleDb
 Module basStrucCode
 
 #Region "*** struc_Dvn ***"
-    ''' <summary>
-    ''' One record per row of the Dvn table; struc_Dvn_Load fills an array of these.
-    ''' </summary>
-    Public Structure struc_Dvn
-        Dim iDvnID As Integer
-        Dim sRef As String
-        Dim sDescr As String
-        Dim sAct As String
-        Dim iUsrID As String
-        Dim dUpdTime As Date
-        Dim iDfltGrmCmpAreaID As Integer
-        Dim sMK5ExpDir As String
-    End Structure
-
     Sub struc_Dvn_Load(ByVal iDvnId As Integer, _
                                 ByRef strucDvn() As struc_Dvn, _
                                 ByRef cn As OleDbConnection)
@@ -87,15 +73,6 @@ Module basStrucCode
 #End Region
 
 #Region "*** struc_GrmCmpArea ***"
-    Public Structure struc_GrmCmpArea
-        Dim iGrmCmpAreaID As Integer
-        Dim sRef As String
-        Dim sDescr As String
-        Dim sAct As String
-        Dim iUsrID As Integer
-        Dim dUpdTime As Date
-    End Structure
-
     Sub struc_GrmCmpArea_Load(ByVal iGrmCmpAreaID As Integer, _
                               ByRef strucGrmCmpArea() As struc_GrmCmpArea, _
                               ByRef cn As OleDbConnection)
@@ -152,13 +129,6 @@ Module basStrucCode
 #End Region
 
 #Region "*** struc_Lang ***"
-    Public Structure struc_Lang
-        Dim sLngRef As String
-        Dim iNum As Integer
-        Dim sTxt As String
-        Dim sNoUpd As String
-    End Structure
-
     ''' <summary>
     ''' sFunc is "0;LngRef;Num". Code "0" is the only one that builds a query.
     ''' </summary>

@@ -242,7 +242,7 @@ Partial Module basStrucCode
 					strucKsPrtPanRoute(K).iPanRoute = -1
 					' Area GcIDs are looked up only in the I = -1 pass, and later routes reuse
 					' iAreaGcID, so that pass must stay first.
-					iAreaGcID(J) = iGcID(strucKsPrtUnitArea(J).sMK6Info, cn)
+					iAreaGcID(J) = get_iGcID(strucKsPrtUnitArea(J).sMK6Info, cn)
 				Else
 					strucKsPrtPanRoute(K).sPanRoute = strucSysPanRoute(I).sRef
 					strucKsPrtPanRoute(K).iPanRoute = I

@@ -124,7 +124,7 @@ Partial Module basStrucCode
             End If
 
             If strucDataForHdr(0).iKsId <> 0 Then
-                strucDataForHdr(0).sKsRef = sKsRefSz(1, strucDataForHdr(0).iKsId, cn)
+                strucDataForHdr(0).sKsRef = get_sKsRefSz(1, strucDataForHdr(0).iKsId, cn)
             End If
             ' The order sets precedence: the record's own type is read first, and later rows fill
             ' only fields still empty or zero.
@@ -449,9 +449,9 @@ Partial Module basStrucCode
         For iCnt = 0 To dsData.Tables(0).Rows.Count - 1
             rowData = dsData.Tables(0).Rows(iCnt)
             sTag = CStr(sTag + rowData("Info"))
-            ' An entry is closed by each Line-0 row and by the last row. The closing row's Info is
-            ' appended first, and its Type is stored.
-            If iCnt = dsData.Tables(0).Rows.Count - 1 Or rowData("Line") = 0 Then
+            ' An entry is closed by the row before the next Line-0 row and by the last row. The
+            ' closing row's Info is appended first, and its Type is stored.
+            If iCnt = dsData.Tables(0).Rows.Count - 1 OrElse dsData.Tables(0).Rows(iCnt + 1)("Line") = 0 Then
                 strucGcArea(iRowPos).sArea = aryParam(0)
                 strucGcArea(iRowPos).sType = rowData("Type")
                 strucGcArea(iRowPos).sGcInfo = sTag

@@ -183,6 +183,7 @@ Public Class ucCboGc
         ' and 11 return a different column set with no Act.
         cboGc.DataSource = Nothing
         cboGc.ClearFields()
+        cboGc.FetchRowStyles = False
         cboGc.DataSource = ds.Tables(sMasterAlias)
 
         '016 Value from table int ;Ref as from table RefMaster.
@@ -496,7 +497,7 @@ Public Class ucCboGc
         End If
     End Sub
     Public Sub SetcboGC_MoveNext()
-        If cboGc.SelectedIndex <= cboGc.ListCount - 1 Then
+        If cboGc.SelectedIndex < cboGc.ListCount - 1 Then
             cboGc.SelectedIndex = cboGc.SelectedIndex + 1
         End If
     End Sub

@@ -55,8 +55,8 @@ Partial Public Class ucGcGrp
         Dim sNA As String = ""
         Select Case pub_iGrdForSel
             Case 0 : sNA = grdGcGrp(grdGcGrp.Row, 3)
-            Case 2 : sNA = grdGcGrp(grdGcGrpPan.Row, 3)
-            Case 1 : sNA = grdGcGrp(grdGcGrpSz.Row, 3)
+            Case 2 : sNA = grdGcGrpPan(grdGcGrpPan.Row, 3)
+            Case 1 : sNA = grdGcGrpSz(grdGcGrpSz.Row, 3)
         End Select
         ' Column 3 holds a flag code. "SC", "KS" and "RS" add their own text, while any other
         ' non-empty code shows only the 560 prefix. Answering Yes clears the flag so the values
@@ -73,8 +73,8 @@ Partial Public Class ucGcGrp
                 sNA = ""
                 Select Case pub_iGrdForSel
                     Case 0 : grdGcGrp(grdGcGrp.Row, 3) = ""
-                    Case 2 : grdGcGrp(grdGcGrpPan.Row, 3) = ""
-                    Case 1 : grdGcGrp(grdGcGrpSz.Row, 3) = ""
+                    Case 2 : grdGcGrpPan(grdGcGrpPan.Row, 3) = ""
+                    Case 1 : grdGcGrpSz(grdGcGrpSz.Row, 3) = ""
                 End Select
             End If
         End If

@@ -114,7 +114,7 @@ Partial Public Class ucGcGrp
             'Check to see if column was deleted
             For iCol = 4 To grd.Columns.Count - 2           'Ignore the last column
                 'check column displayed
-                If grd.Splits(1).DisplayColumns(iCol).Visible = True Then
+                If grd.Splits(1).DisplayColumns(iCol).Visible = True And grd.Columns(iCol).Caption <> "" Then
 
                     'Check for **DELETE** caption
                     If grd.Columns(iCol).Caption = "**DELETE**" Then
@@ -175,13 +175,12 @@ Partial Public Class ucGcGrp
                         Next
 
 
-                        ' Exit Do ends the whole scan after one removal, so a call removes at most
-                        ' one column.
-                        Exit Do
+                        ' Exit For restarts the scan after each removal, until no column is removed.
+                        Exit For
                     End If
                 Else
                     ' Visible data columns are expected to sit before any hidden one, so the scan
-                    ' stops at the first hidden column.
+                    ' stops at the first hidden or blank column.
                     Exit Do
                 End If
             Next iCol
@@ -635,6 +634,7 @@ NextGDDatMerge:
                                 Exit For
                             End If
                         Next
+                        If iPos = 0 Then sSave = Mid(sInf, 1, 1024) : sInf = Mid(sInf, 1025)
                     Else
                         sInf = ""
                     End If

@@ -228,6 +228,7 @@ Public Class ucGrdGc
         If pub_sGrdGcOpt(co_GrdGcOpt_YAct) <> "" Then
             xGcCmd.Parameters.AddWithValue("@Act", pub_sGrdGcOpt(co_GrdGcOpt_YAct))
         End If
+        xGcAdt = New OleDbDataAdapter
         xGcAdt.SelectCommand = xGcCmd
         xGcAdt.TableMappings.Add("Table", "GcItem")
         xDs = New DataSet

@@ -62,6 +62,7 @@ Public Class ucMov
             ' the new ones.
             cboMov.DataSource = Nothing
             cboMov.ClearFields()
+            cboMov.FetchRowStyles = False
             cboMov.DataSource = myDataSet.Tables(sTable)
 
             ' The query must return ID and Ref columns. ID is the value passed to the host, Ref is

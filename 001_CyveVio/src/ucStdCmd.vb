@@ -118,7 +118,7 @@ Public Class ucStdCmd
 
         'check general options
         If InStr(sAreaSec, "H") > 0 Then
-            bSaveHist = False
+            bSaveHist = True
         End If
         If InStr(sAreaSec, "D") > 0 Then
             bDelete = True

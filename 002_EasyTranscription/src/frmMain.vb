@@ -502,7 +502,7 @@ Public Class frmMain
 
         Else
 
-            lblPlayStatus.Text = lblPlayStatus.Text & " : " & dCurrentTimer.ToString("h:mm:ss")
+            lblPlayStatus.Text = lblPlayStatus.Text & " : " & dCurrentTimer.ToString("H:mm:ss")
 
             lblPlayStatus.Text = lblPlayStatus.Text & " of " & dTotalTimer.ToString("h:mm:ss")
 
@@ -1250,6 +1250,7 @@ Public Class frmMain
         ' Close communications with the device and tidy up.
 
         CloseCommunications()
+        transferInProgress = False
 
 
         tmrReadTimeout.Stop()
@@ -1451,8 +1452,7 @@ Public Class frmMain
 
             End If
 
-            ' This is the only place transferInProgress is cleared. OnDataCollect starts no new
-            ' read until it has run.
+            ' Cleared here and by OnReadTimeout. OnDataCollect starts no new read until then.
             transferInProgress = False
 
         Catch ex As Exception
