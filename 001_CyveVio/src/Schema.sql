@@ -132,6 +132,12 @@ INSERT INTO Gc (GcID, Ref, Descr, TypeInf, SaveRef) VALUES (5, 'SYS_PAN_ROUTE', 
 INSERT INTO Gc (GcID, Ref, Descr, TypeInf, SaveRef) VALUES (6, 'SYS_GEN_YES_NO', 'Yes or no', 0, '0');
 INSERT INTO Gc (GcID, Ref, Descr, TypeInf, SaveRef) VALUES (7, 'SITE_GEN_GA', 'Gauges', 1, '1');
 INSERT INTO Gc (GcID, Ref, Descr, TypeInf, SaveRef) VALUES (8, 'SITE_ADDDIR', 'Folders of added files', 2, '1');
+-- DFLT_FB_KSHDR_*: the fabric header settings a panel's top-stitch text is made with (basFrmTran.4
+-- Fb_sStLen); with no item stored each takes sGetDefault's built-in value.
+INSERT INTO Gc (GcID, Ref, Descr) VALUES (101, 'DFLT_FB_KSHDR_CPRE', 'Course prefix'), (102, 'DFLT_FB_KSHDR_WPRE', 'Wale prefix'),
+  (103, 'DFLT_FB_KSHDR_CWNUM', 'Course/wale count'), (104, 'DFLT_FB_KSHDR_CW_PRTUNIT', 'Course/wale print unit'),
+  (105, 'DFLT_FB_KSHDR_CW_PRTDP', 'Course/wale decimals'), (106, 'DFLT_FB_KSHDR_CW_INCSHRA', 'Course/wale ratio'),
+  (107, 'DFLT_FB_KSHDR_STLENUNIT', 'Stitch length unit'), (108, 'DFLT_FB_KSHDR_INCNONDL', 'Needles with stitch length');
 
 -- SYS_SECAREA: one area per component; MK6Info holds the area's options H history, D delete, P print.
 INSERT INTO GcItem (GcID, Ref, Descr, MK6Info) VALUES (1, 'YN', 'Yarn', 'HDP');
@@ -161,9 +167,15 @@ INSERT INTO GcItem (GcID, Ref, Descr) VALUES (7, '7', '7 gauge');
 INSERT INTO GcItem (GcID, Ref, Descr) VALUES (7, '12', '12 gauge');
 INSERT INTO GcItem (GcID, Ref, Descr) VALUES (7, '14', '14 gauge');
 
--- ===== a first division and area
+-- ===== a first division, area and user
 INSERT INTO GrmCmpArea (GrmCmpAreaID, Ref, Descr) VALUES (1, 'GEN', 'General');
 INSERT INTO Dvn (DvnID, Ref, Descr, DfltGrmCmpAreaID) VALUES (1, 'MAIN', 'Main division', 1);
+INSERT INTO Usr (UsrID, Init, Name) VALUES (1, 'ADM', 'Administrator');
+
+-- ===== the scalers (ScScl; SclSite is the site's name shown for Scl) and their texts (set 1)
+INSERT INTO ScScl (Pos, Scl, SclSite) VALUES (1, 'A', ''), (2, 'B', ''), (3, 'C', ''), (4, 'D', 'NW');
+INSERT INTO ScSclLng (ScSclLngID, Scl, Descr) VALUES (1, 'A', 'Chest width'), (1, 'B', 'Body length'),
+  (1, 'C', 'Sleeve length'), (1, 'D', 'Neck width');
 
 -- ===== language texts (GBR)
 INSERT INTO Lng (LngRef, Num, Txt) VALUES

@@ -43,12 +43,11 @@ Partial Public Class frmMain
     Public Sub New()
         Text = "CyveVio"
         ClientSize = New Size(1000, 700)
-        ucStdCmd1.Location = New Point(4, 4)
-        ucMov1.Location = New Point(290, 4)
-        ucCboGc1.Location = New Point(4, 42)
-        tabGroups.SetBounds(4, 70, 992, 626)
-        tabGroups.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
-        Controls.AddRange(New Control() {ucStdCmd1, ucMov1, ucCboGc1, tabGroups})
+        Dim pnlTop As New FlowLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True}
+        pnlTop.Controls.AddRange(New Control() {ucStdCmd1, ucMov1, ucCboGc1})
+        pnlTop.SetFlowBreak(ucMov1, True)
+        tabGroups.Dock = DockStyle.Fill
+        Controls.AddRange(New Control() {tabGroups, pnlTop})
     End Sub
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)

@@ -246,7 +246,7 @@ Public Class ucFiles
                     ' "\AB123.pdf".
                     For Each sFile In sDirList
                         ' Reference File Name
-                        If InStr(UCase(sFile), "\" + UCase(sList) + ".") <> 0 Then
+                        If InStr(UCase(sFile), Path.DirectorySeparatorChar + UCase(sList) + ".") <> 0 Then
                             'LOAD GRDFILES
                             grdFiles.AddRow("-1;" + sFileNameToDesc(sFile) + ";" + sFile)
                         End If
@@ -255,7 +255,7 @@ Public Class ucFiles
                 End Try
                 ' find group files
                 Try
-                    sGroupDirList = Directory.GetDirectories(dr.Item(1) + sDir)
+                    sGroupDirList = Directory.GetDirectories(sDir, sList)
                     For Each sGroupList In sGroupDirList
                         ' search files
                         sGroupFileList = Directory.GetFiles(sDir + sList + "\")
@@ -305,7 +305,7 @@ Public Class ucFiles
         Dim sDesc As String = ""
         ' Keeps the text after the last backslash, e.g. "\\srv\docs\AB123.pdf" gives "AB123.pdf";
         ' without a backslash the whole name is kept.
-        Dim words() As String = Split(sFileName, "\")
+        Dim words() As String = Split(sFileName, Path.DirectorySeparatorChar)
         sDesc = words(UBound(words))
         sFileNameToDesc = sDesc
     End Function

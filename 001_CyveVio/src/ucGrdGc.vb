@@ -576,7 +576,7 @@ Public Class ucGrdGc
             End If
 
 
-            If e.Cancel = False Then
+            If e.Cancel = False And Me.grdGc.Columns(Me.grdGc.Col).Value.ToString <> "" Then
                 '----------------------------------
                 'Check less than and greater than
                 'if the column has < then the value
@@ -779,7 +779,7 @@ Public Class ucGrdGc
                     Next iColCtr
                 End If
                 If bMatch = True Then
-                    Exit For
+                    Exit Function
                 End If
             Next iTmpRowCtr
         Next iRowCtr
@@ -789,7 +789,7 @@ Public Class ucGrdGc
         grdGc_get_Single_RowRef = ""
         ' Rows out of range return "". Column 0 holds Pos, the index into pub_yGcItem.
         If iRow <= Me.grdGc.RowCount - 1 Then
-            If pub_sGrdGcOpt(co_GrdGcOpt_XSel) = "Ref" Then
+            If pub_sGrdGcOpt(co_GrdGcOpt_YSel) = "Ref" Then
                 grdGc_get_Single_RowRef = pub_yGcItem(Me.grdGc(iRow, 0)).sRef
             Else
                 grdGc_get_Single_RowRef = CStr(pub_yGcItem(Me.grdGc(iRow, 0)).iGcItemID)

@@ -989,7 +989,7 @@ Public Class ucGrdPan
                         ' clash, so each clashing row shows its own message.
                         If grdPan.Columns(co_grdPan_Ref).Value = grdPan.Item(i, co_grdPan_Ref).ToString And i <> grdPan.Row Then
                             MsgBox(lngReturnTxt(My.Settings.Lng, 257, pub_cn) + ": " + grdPan.Columns(co_grdPan_Ref).Value, vbCritical, _
-                                    My.Settings.Lng)
+                                    My.Settings.Lng_Error)
                             e.Cancel = True
                         End If
                     Next
@@ -1006,12 +1006,12 @@ Public Class ucGrdPan
 
                     If Not bOk Then
                         MsgBox(lngReturnTxt(My.Settings.Lng, 264, pub_cn) + ": " + grdPan.Columns(co_grdPan_Ref).Value, vbCritical, _
-                                My.Settings.Lng)
+                                My.Settings.Lng_Error)
                         e.Cancel = True
                     End If
                 Else
-                    ' Clearing the Ref also resets the Id to 0 and clears the description.
-                    grdPan.Columns(co_grdPan_Id).Value = 0
+                    ' Clearing the Ref also clears the Id and the description, so the row is not saved.
+                    grdPan.Columns(co_grdPan_Id).Value = ""
                     grdPan.Columns(co_grdPan_Descr).Value = ""
                 End If
                 If Not e.Cancel Then
@@ -1228,7 +1228,7 @@ Public Class ucGrdPan
                     MsgBox(lngReturnTxt(My.Settings.Lng, 229, pub_cn), vbCritical, My.Settings.Lng_Error)
                 End If
 
-            ' Gauge tries the Ref as typed, then the description in upper case, and stores the
+            ' Gauge tries the Ref in upper case, then the description as typed, and stores the
             ' Ref, matching cboGa.
             Case co_grdPan_Gauge
                 sValue = grdPan.Columns(co_grdPan_Gauge).Value.ToString.Trim
@@ -1237,9 +1237,9 @@ Public Class ucGrdPan
                     grdPan.Columns(co_grdPan_Gauge).Value = ""
                 Else
                     ' Find the row it is on
-                    iPos = struc_GcItem_iItemPos("sRef;" & grdPan.Columns(co_grdPan_Gauge).Value.ToString.Trim & ";", pub_ValidGa)
+                    iPos = struc_GcItem_iItemPos("sRef;" & grdPan.Columns(co_grdPan_Gauge).Value.ToString.Trim.ToUpper & ";", pub_ValidGa)
                     If iPos = -1 Then
-                        iPos = struc_GcItem_iItemPos("sDescr;" & grdPan.Columns(co_grdPan_Gauge).Value.ToString.Trim.ToUpper & ";", pub_ValidGa)
+                        iPos = struc_GcItem_iItemPos("sDescr;" & grdPan.Columns(co_grdPan_Gauge).Value.ToString.Trim & ";", pub_ValidGa)
                     End If
 
                     If iPos = -1 Then

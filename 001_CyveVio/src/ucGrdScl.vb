@@ -44,6 +44,7 @@ Public Class ucGrdScl
 
         pub_iFunc = iFunc
         pub_bAllScl = bAllScl
+        lblScl.Text = lblTxt
 
         ' Passing the default "GBR" keeps any language already stored. Any other value replaces
         ' the shared setting that every lookup below reads.
@@ -476,7 +477,7 @@ Public Class ucGrdScl
                             If CDbl(grdScl.Columns(grdScl.Col).Value) <= 0 Then
                                 MsgBox(sTxt_337_The_maximum_length_for_the_tolerance_pair_must_be_empty_if_the_tolerence_applies_to_all_lengths, MsgBoxStyle.Critical, My.Settings.Lng_Error)
                                 e.Cancel = True
-                            ElseIf CDbl(grdScl.Columns(grdScl.Col).Value) <= CDbl(grdScl.Columns(6).Value) Then
+                            ElseIf CDbl(grdScl.Columns(grdScl.Col).Value) <= Val(grdScl.Columns(6).Value.ToString) Then
                                 MsgBox(sTxt_338_The_maximum_length_for_the_tolerance_pair_must_more_than_the_previous_pair, MsgBoxStyle.Critical, My.Settings.Lng_Error)
                                 e.Cancel = True
                             End If

@@ -101,7 +101,7 @@ Public Class ucHist
         sHistLoad = "History"
         If grdHist.RowCount > 0 Then
             sHistLoad = sHistLoad + " * "
-            txtHistDescr.Value = CType((grdHist(grdHist.Row, grdHist.Columns.Count - 1)), String).ToString
+            txtHistDescr.Value = grdHist(grdHist.Row, grdHist.Columns.Count - 1).ToString
         End If
 
 

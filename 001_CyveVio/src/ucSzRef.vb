@@ -46,7 +46,7 @@ Public Class ucSzRef
             My.Settings.Lng = sLng
         End If
 
-        lblSz.Value = sLbl
+        lblSz.Text = sLbl
         ' Clearing the binding and deleting every row lets Configure be called again without
         ' keeping earlier rows.
         grdSz.SetDataBinding()                                              ' Need to Reinitialise the grid before loading data into it
@@ -97,9 +97,9 @@ Public Class ucSzRef
         If sSizeRef <> "" Then
             sArr = Split(sSizeRef, ";")
             For i = 0 To UBound(sArr)
-                grdSz(i, 0) = sArr(i)
+                grdSz(i, 0) = Split(sArr(i), "#")(0)
                 If iFunc = 1 Then
-                    grdSz(i, 1) = sArr(i)
+                    grdSz(i, 1) = Mid(sArr(i), InStr(sArr(i) & "#", "#") + 1)
                 End If
             Next
         End If

@@ -16,6 +16,10 @@ Namespace C1.Win.C1TrueDBGrid
         Private mClickOnCurrent As Boolean
         Private mList As ListBox
         Private mOpenDropDown As C1TrueDBDropdown
+        Private mLastKeyDown As KeyEventArgs
+        Private mLastKeyPress As KeyPressEventArgs
+        Private mLastKeyFrom As Object
+        Private mLastPressFrom As Object
 
         Public TabAcrossSplits As Boolean
         Public TabAction As TabActionEnum
@@ -304,6 +308,7 @@ Namespace C1.Win.C1TrueDBGrid
             Dim oEditor As Control = Grid.EditingControl
             Dim bEditing As Boolean = Grid.IsCurrentCellInEditMode And oEditor IsNot Nothing
             If bEditing Then
+                AddTypedRow(mRow)
                 Dim oValue As Object = Columns(mCol).ValueItems.ValueOf(oEditor.Text)
                 SetCell(mRow, mCol, If(oValue, oEditor.Text))
             End If
@@ -540,8 +545,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         ''' <summary>Also Space toggles a check box, and F2 or Alt+Down opens a list-only column's list.</summary>
         Private Sub Grid_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
-            OnKeyDown(e)
-            If e.Handled Or Columns.Count = 0 Then Return
+            If RaisedKeyDown(sender, e) Or Columns.Count = 0 Then Return
             If e.KeyData = Keys.Space And Columns(mCol).ValueItems.Presentation = PresentationEnum.CheckBox Then
                 ToggleCheck()
                 e.Handled = True
@@ -551,11 +555,48 @@ Namespace C1.Win.C1TrueDBGrid
             End If
         End Sub
 
+        ''' <summary>Enter in the editor moves on, as it does outside it.</summary>
+        Private Sub Editor_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            If RaisedKeyDown(sender, e) Then Return
+            If e.KeyCode = Keys.Escape Then CloseLists()
+            If e.KeyData = Keys.Enter Then
+                e.SuppressKeyPress = True
+                Grid.MoveOn()
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Raises KeyDown once. The key that starts an edit reaches both the inner grid and its
+        ''' editor; the second one only follows what the handler decided. Returns whether it was
+        ''' the second, or handled.
+        ''' </summary>
+        Private Function RaisedKeyDown(ByVal oFrom As Object, ByVal e As KeyEventArgs) As Boolean
+            If mLastKeyDown IsNot Nothing AndAlso mLastKeyFrom IsNot oFrom AndAlso mLastKeyDown.KeyData = e.KeyData Then
+                e.SuppressKeyPress = mLastKeyDown.SuppressKeyPress
+                e.Handled = mLastKeyDown.Handled
+                mLastKeyDown = Nothing
+                Return True
+            End If
+            OnKeyDown(e)
+            mLastKeyDown = e
+            mLastKeyFrom = oFrom
+            Return e.Handled
+        End Function
+
         Private Sub Grid_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-            OnKeyPress(e)
+            If mLastKeyPress IsNot Nothing AndAlso mLastPressFrom IsNot sender AndAlso mLastKeyPress.KeyChar = e.KeyChar Then
+                e.Handled = mLastKeyPress.Handled
+                mLastKeyPress = Nothing
+            Else
+                OnKeyPress(e)
+                mLastKeyPress = e
+                mLastPressFrom = sender
+            End If
         End Sub
 
         Private Sub Grid_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs)
+            mLastKeyDown = Nothing
+            mLastKeyPress = Nothing
             OnKeyUp(e)
         End Sub
 
@@ -567,11 +608,6 @@ Namespace C1.Win.C1TrueDBGrid
             AddHandler e.Control.KeyDown, AddressOf Editor_KeyDown
             AddHandler e.Control.KeyPress, AddressOf Grid_KeyPress
             AddHandler e.Control.KeyUp, AddressOf Grid_KeyUp
-        End Sub
-
-        Private Sub Editor_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
-            OnKeyDown(e)
-            If e.KeyCode = Keys.Escape Then CloseLists()
         End Sub
 
     End Class

@@ -44,6 +44,11 @@ Namespace C1.Win.C1TrueDBGrid
             End Try
         End Function
 
+        ''' <summary>Moves to the next cell, as Tab does.</summary>
+        Friend Sub MoveOn()
+            ProcessDialogKey(Keys.Tab)
+        End Sub
+
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
             If EnterMovesRight And e.KeyData = Keys.Enter Then e = New KeyEventArgs(Keys.Tab)
             If IsMoveKey(e.KeyData) AndAlso Not MayLeave() Then Return True
@@ -315,6 +320,13 @@ Namespace C1.Win.C1TrueDBGrid
             Rows.Add(oRow)
         End Sub
 
+        ''' <summary>Typing into the new-row line of a grid that allows adding makes the row.</summary>
+        Friend Sub AddTypedRow(ByVal iRow As Integer)
+            Do While iRow >= Rows.Count And iRow < Grid.RowCount And Grid.AllowUserToAddRows
+                AddStorageRow()
+            Loop
+        End Sub
+
         Friend Sub DeleteRows(ByVal iRow As Integer, ByVal iCount As Integer)
             For i As Integer = 1 To iCount
                 If iRow < 0 Or iRow >= Rows.Count Then Exit For
@@ -550,10 +562,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Sub Grid_CellValuePushed(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs)
             If mColumns.Count = 0 Or SkipPush Then Return
-            ' Typing into the new-row line of a grid that allows adding makes the row.
-            Do While e.RowIndex >= Rows.Count And Grid.AllowUserToAddRows
-                AddStorageRow()
-            Loop
+            AddTypedRow(e.RowIndex)
             SetCell(e.RowIndex, e.ColumnIndex Mod mColumns.Count, e.Value)
         End Sub
 

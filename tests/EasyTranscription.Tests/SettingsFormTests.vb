@@ -26,6 +26,7 @@ Public Class SettingsFormTests
                                          sKeys = f.cboPPKey.Text & " " & f.cboBKey.Text & " " & f.cboFKey.Text
                                          f.cboFKey.Text = "Z"
                                          f.txtBSingleSkipTime.Text = "3"
+                                         f.tabCongfig.SelectedIndex = 1
                                          f.cboDictionary.Text = "English (British)"
                                          f.grdAutoCorrect.AddRow("teh;the")
                                          f.grdAutoCorrect.AddRow(" ;blank")
@@ -37,9 +38,9 @@ Public Class SettingsFormTests
             ' The change of pedal type asks before the key presets follow.
             steps.Answer(DialogResult.Yes, "Confirm Action")
             AppForms.Forms.frmSettings.ShowDialog()
+            File.Delete(sDictionary)
             Assert.AreEqual(0, steps.Left)
         End Using
-        File.Delete(sDictionary)
 
         Dim sLines() As String = File.ReadAllLines(TestUserFolder.AppFile("EasyTranscription.settings"))
         Assert.AreEqual("P B F", sKeys)

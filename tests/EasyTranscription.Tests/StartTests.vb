@@ -92,7 +92,8 @@ Friend Class DialogSteps
         If mSteps.Count > 0 Then f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso mSteps.Peek().Key(x))
         If f IsNot Nothing Then
             mLast = Date.Now
-            mSteps.Dequeue().Value.Invoke(f)
+            ' Posted, so that dialogs the step opens get ticks of their own.
+            f.BeginInvoke(mSteps.Dequeue().Value, f)
         ElseIf (Date.Now - mLast).TotalSeconds > 20 Then
             For Each x As Form In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.Modal).ToList()
                 x.DialogResult = DialogResult.Cancel
@@ -126,8 +127,12 @@ Public Class StartTests
                                         f.chkRead.Checked = True
                                         f.cmdContinue.PerformClick()
                                     End Sub)
-            ' Saving with nothing chosen warns and keeps the choice open.
-            steps.On(Of frmInitialInput)(Sub(f) f.cmdSave.PerformClick())
+            ' The focus checks the first option as the form opens; with none chosen, saving warns
+            ' and keeps the choice open.
+            steps.On(Of frmInitialInput)(Sub(f)
+                                             f.optKeyboard.Checked = False
+                                             f.cmdSave.PerformClick()
+                                         End Sub)
             steps.Answer(DialogResult.OK)
             steps.On(Of frmInitialInput)(Sub(f)
                                              f.optKeyboard.Checked = True
@@ -170,11 +175,11 @@ Public Class StartTests
             Dim g As basStruc.struc_Settings_Global = GetType(frmMain).GetField("pub_SettingsGlobal", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main)
             Assert.AreEqual("KEYBOARDMEDIA", g.sPeddleType)
 
-            steps.Answer(DialogResult.No)
+            steps.Answer(DialogResult.No, "Confirm Action")
             main.Close()
             Assert.IsTrue(main.Visible)
 
-            steps.Answer(DialogResult.Yes)
+            steps.Answer(DialogResult.Yes, "Confirm Action")
             main.Close()
             Assert.AreEqual(0, steps.Left)
             Assert.IsFalse(main.Visible)

@@ -4,7 +4,7 @@ Option Explicit On
 Namespace My.Resources
 
     ''' <summary>
-    ''' A strongly-typed resource class, for looking up localized strings, etc.
+    ''' The program's own resources (My.Resources): OpenSound, the image of frmMain's Open sound button.
     ''' </summary>
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
      Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(), _
@@ -12,8 +12,6 @@ Namespace My.Resources
     Friend Module Resources
 
         Private resourceMan As Global.System.Resources.ResourceManager
-
-        Private resourceCulture As Global.System.Globalization.CultureInfo
 
         Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
@@ -24,18 +22,9 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend Property Culture() As Global.System.Globalization.CultureInfo
-            Get
-                Return resourceCulture
-            End Get
-            Set(ByVal value As Global.System.Globalization.CultureInfo)
-                resourceCulture = value
-            End Set
-        End Property
-
         Friend ReadOnly Property OpenSound() As System.Drawing.Bitmap
             Get
-                Return CType(ResourceManager.GetObject("OpenSound", resourceCulture), System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("OpenSound"), System.Drawing.Bitmap)
             End Get
         End Property
     End Module
