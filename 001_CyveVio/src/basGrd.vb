@@ -307,7 +307,7 @@ Module basGrd
     End Function
     ''' <summary>
     ''' Same steps as grd_Cut but returns nothing, so the caller cannot tell whether the user
-    ''' declined. Rows are counted and copied only when column 1 is filled.
+    ''' declined. Rows are counted and copied only when column iColToCheck is filled.
     ''' </summary>
     Public Sub grd_Cut_Special(ByVal iFunc As Integer, ByVal iColToCheck As Integer, ByRef grd As C1.Win.C1TrueDBGrid.C1TrueDBGrid, ByRef sCutArray(,) As String)
         'Special cut is just like cut except that you specify column to check which if empty the row is not copied
@@ -331,7 +331,7 @@ Module basGrd
                 grd.SelectedRows.Add(grd.Bookmark)
             End If
             For Each iRow As Integer In grd.SelectedRows
-                If grd(iRow, 1).ToString.Trim <> "" Then iSelRowNumb += 1
+                If grd(iRow, iColToCheck).ToString.Trim <> "" Then iSelRowNumb += 1
             Next
             ReDim sCutArray(iSelRowNumb, grd.Columns.Count)
             Dim sBook(grd.SelectedRows.Count - 1)
@@ -341,7 +341,7 @@ Module basGrd
             For Each iRow As Integer In grd.SelectedRows
                 sBook(iCount) = iRow
                 iCount += 1
-                If grd(iRow, 1).ToString.Trim <> "" Then
+                If grd(iRow, iColToCheck).ToString.Trim <> "" Then
                     iSelRowNumb = iSelRowNumb + 1
                     'Cut the bookmark rows 1 at a time
                     For c = 0 To grd.Columns.Count - 1

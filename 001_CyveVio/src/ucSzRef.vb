@@ -246,7 +246,7 @@ Public Class ucSzRef
     '********************************************************************************************* 
     Private Sub cmdCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCut.Click
         Dim bRtn As Boolean
-        bRtn = basGrd.grd_Cut(grdSz, pub_sCutArray)
+        basGrd.grd_Cut_Special(1, 0, grdSz, pub_sCutArray)
     End Sub
     '********************************************************************************************* 
     'NAME:          cmdPaste_Click

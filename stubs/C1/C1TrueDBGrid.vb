@@ -376,7 +376,9 @@ Namespace C1.Win.C1TrueDBGrid
         ''' cell starts editing it.
         ''' </summary>
         Private Sub Grid_CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
-            If e.Button <> MouseButtons.Left Or e.RowIndex < 0 Or e.ColumnIndex < 0 Or Columns.Count = 0 Then Return
+            If e.Button <> MouseButtons.Left Or Columns.Count = 0 OrElse Grid.CurrentCell Is Nothing Then Return
+            ' A click that BeforeRowColChange kept from moving there does nothing.
+            If e.RowIndex <> Grid.CurrentCell.RowIndex Or e.ColumnIndex <> Grid.CurrentCell.ColumnIndex Then Return
             If Columns(mCol).ValueItems.Presentation = PresentationEnum.CheckBox Then
                 ToggleCheck()
             ElseIf mClickOnCurrent And Not Grid.IsCurrentCellInEditMode Then

@@ -204,8 +204,8 @@ Namespace C1.Win.C1TrueDBGrid
             End Get
             Set(ByVal value As String)
                 mPropBag = value
-                Dim lst As New List(Of String())
                 If value Is Nothing OrElse value = "" Then Return
+                Dim lst As New List(Of String())
                 Dim asEntry() As String = value.Split(";"c)
                 For i As Integer = 0 To asEntry.Length - 1
                     If asEntry(i) = "" And i = asEntry.Length - 1 Then Exit For
@@ -404,7 +404,11 @@ Namespace C1.Win.C1TrueDBGrid
             End If
             If oColumn.NumberFormat <> "" And sText <> "" Then
                 Try
-                    If IsNumeric(oValue) And TypeOf oValue Is String Then oValue = CDbl(oValue)
+                    If TypeOf oValue Is String And IsNumeric(oValue) Then
+                        oValue = CDbl(oValue)
+                    ElseIf TypeOf oValue Is String And IsDate(oValue) Then
+                        oValue = CDate(oValue)
+                    End If
                     Return Format(oValue, oColumn.NumberFormat)
                 Catch ex As Exception
                     Return sText

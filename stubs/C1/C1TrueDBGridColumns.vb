@@ -8,14 +8,15 @@ Namespace C1.Win.C1TrueDBGrid
     ''' </summary>
     Public Class C1DataColumn
         Friend Owner As C1GridBase
-        ''' <summary>The column of the grid's own table that holds this column in unbound mode.</summary>
+        ''' <summary>The table column holding the cells; Nothing in a bound grid without that field.</summary>
         Friend Store As DataColumn
         Private mCaption As String = ""
         Private mValueItems As ValueItems
-        Private mDropDown As C1TrueDBDropdown
         Public DataField As String = ""
         Public Tag As Object
         Public NumberFormat As String = ""
+        ''' <summary>The dropdown that edits this column's cells with a list.</summary>
+        Public DropDown As C1TrueDBDropdown
 
         Public Sub New()
             mValueItems = New ValueItems(Me)
@@ -35,16 +36,6 @@ Namespace C1.Win.C1TrueDBGrid
             Get
                 Return mValueItems
             End Get
-        End Property
-
-        ''' <summary>The dropdown that edits this column's cells with a list.</summary>
-        Public Property DropDown() As C1TrueDBDropdown
-            Get
-                Return mDropDown
-            End Get
-            Set(ByVal value As C1TrueDBDropdown)
-                mDropDown = value
-            End Set
         End Property
 
         Public Property Value() As Object

@@ -64,13 +64,14 @@ End Class
 
 ''' <summary>
 ''' Runs act; the modal window it opens (MsgBox, InputBox, a file or print dialog) gets sText in its
-''' text fields (unless Nothing) and is left by its button sButton. Returns the window's title, ""
-''' when none opened.
+''' text fields (unless Nothing) and is left by its button sButton, a second after it opened (a file
+''' dialog clicked while it still lists its folder hangs under Mono). Returns the window's title,
+''' "" when none opened.
 ''' </summary>
 Friend Module ModalAnswer
     Friend Function sAnswer(ByVal sButton As String, ByVal sText As String, ByVal act As Action) As String
         Dim sTitle As String = ""
-        Dim tmr As New Timer With {.Interval = 100}
+        Dim tmr As New Timer With {.Interval = 1000}
         AddHandler tmr.Tick,
             Sub()
                 Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
@@ -78,7 +79,7 @@ Friend Module ModalAnswer
                 tmr.Stop()
                 sTitle = frm.Text
                 Dim lst As List(Of Control) = AllControls(frm)
-                If sText IsNot Nothing Then lst.Where(Function(c) TypeOf c Is TextBox Or TypeOf c Is ComboBox).ToList.ForEach(Sub(c) c.Text = sText)
+                If sText IsNot Nothing Then lst.Where(Function(c) c.GetType Is GetType(TextBox) Or c.GetType Is GetType(ComboBox)).ToList.ForEach(Sub(c) c.Text = sText)
                 lst.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = sButton).PerformClick()
             End Sub
         tmr.Start()
@@ -136,7 +137,7 @@ Public Class HistTests
     Public Sub NewAndPrint_GoThroughTheHost()
         Using frm As frmMain = frmStarted("SC1")
             Dim uc As ucHist = OnTab(frm.ucHist1)
-            Assert.That(sAnswer("OK", "new note", Sub() uc.cmdHistNew.PerformClick()), [Is].Not.Empty)
+            Assert.That(sAnswer("OK", "new note", Sub() uc.cmdHistNew.PerformClick()), [Is].EqualTo("History"))
             Assert.That(uc.Parent.Text, [Is].EqualTo("History * "))
             Assert.That(uc.txtHistDescr.Text, [Is].EqualTo("new note"))
             Assert.That(uc.grdHist(0, 3), [Is].EqualTo("SC1"))

@@ -54,22 +54,23 @@ Public Class SzRefTests
         Assert.That(uc.grdSz.Controls.OfType(Of ListBox).Single.Items, [Is].EqualTo({"S", "M", "L"}))
     End Sub
 
+    ' A size without a memo is cut and pasted too.
     <Test>
     Public Sub CutPasteAndInsert_MoveTheSizesWithTheirMemos()
         Dim uc As ucSzRef = Shown(New ucSzRef)
-        uc.ucSzRef_Configure(1, "Sizes", "S#a;M#b;L#c", cn)
+        uc.ucSzRef_Configure(1, "Sizes", "S;M#b;L#c", cn)
         uc.cmdCut.PerformClick()
         Assert.That(sSizes(uc), [Does].StartWith("M#b;L#c;#;"))
         uc.grdSz.Row = 1
         uc.cmdPaste.PerformClick()
-        Assert.That(sSizes(uc), [Does].StartWith("M#b;S#a;L#c;#;"))
+        Assert.That(sSizes(uc), [Does].StartWith("M#b;S#;L#c;#;"))
         uc.grdSz.Row = 0
         uc.cmdInsAbove.PerformClick()
         uc.grdSz.Row = 2
         uc.cmdInsBelow.PerformClick()
-        Assert.That(sSizes(uc), [Is].EqualTo("#;M#b;S#a;#;L#c;#;"))
+        Assert.That(sSizes(uc), [Is].EqualTo("#;M#b;S#;#;L#c;#;"))
         Assert.That(uc.grdSz.Row, [Is].EqualTo(3))
-        Assert.That(uc.ucSzRef_sGetSizeRefs(), [Is].EqualTo("M#B;S#A;L#C"))
+        Assert.That(uc.ucSzRef_sGetSizeRefs(), [Is].EqualTo("M#B;S#;L#C"))
     End Sub
 
     ' Leaving a size that repeats another, or a blank between two sizes, shows the error and stays.
