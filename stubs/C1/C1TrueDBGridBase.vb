@@ -32,16 +32,21 @@ Namespace C1.Win.C1TrueDBGrid
             Return False
         End Function
 
-        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
-            If EnterMovesRight And keyData = Keys.Enter Then keyData = Keys.Tab
+        ''' <summary>Runs a key's own handling, unless the key moves off a cell LeaveCell keeps.</summary>
+        Private Function KeyMoves(ByVal keyData As Keys, ByVal process As Func(Of Boolean)) As Boolean
             If IsMoveKey(keyData) AndAlso Not MayLeave() Then Return True
             mDepth += 1
             Try
-                Return MyBase.ProcessDialogKey(keyData)
+                Return process()
             Finally
                 mDepth -= 1
                 If mDepth = 0 Then LeaveDone = False
             End Try
+        End Function
+
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            If EnterMovesRight And keyData = Keys.Enter Then keyData = Keys.Tab
+            Return KeyMoves(keyData, Function() MyBase.ProcessDialogKey(keyData))
         End Function
 
         ''' <summary>Moves to the next cell, as Tab does.</summary>
@@ -51,14 +56,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
             If EnterMovesRight And e.KeyData = Keys.Enter Then e = New KeyEventArgs(Keys.Tab)
-            If IsMoveKey(e.KeyData) AndAlso Not MayLeave() Then Return True
-            mDepth += 1
-            Try
-                Return MyBase.ProcessDataGridViewKey(e)
-            Finally
-                mDepth -= 1
-                If mDepth = 0 Then LeaveDone = False
-            End Try
+            Return KeyMoves(e.KeyData, Function() MyBase.ProcessDataGridViewKey(e))
         End Function
 
         ''' <summary>

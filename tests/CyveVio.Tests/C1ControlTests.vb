@@ -3,36 +3,11 @@ Imports CyveVio
 ''' <summary>
 ''' The C1 stand-ins as CyveVio's user controls use them: the code-list combo and navigator
 ''' (C1Combo rows, RowChange, FetchRowStyle, BeforeOpen) and the toolbar buttons (DoubleClick),
-''' on a database that basDb.cnOpenDb creates in a temp folder.
+''' on a database that basDb.cnOpenDb creates in a temp folder (UcDbFixture).
 ''' </summary>
 <TestFixture>
 Public Class C1ControlTests
-    Private sDir As String
-    Private cn As Object
-    Private frmHost As Form
-
-    <SetUp>
-    Public Sub SetUp()
-        sDir = IO.Path.Combine(IO.Path.GetTempPath(), "CyveVioC1" & Guid.NewGuid.ToString("N"))
-        CyveVio.My.MySettings.Default.DbPath = IO.Path.Combine(sDir, "CyveVio.db")
-        CyveVio.My.MySettings.Default.Lng = "GBR"
-        cn = basDb.cnOpenDb()
-        frmHost = New Form
-    End Sub
-
-    <TearDown>
-    Public Sub TearDown()
-        frmHost.Dispose()
-        cn.Close()
-        IO.Directory.Delete(sDir, True)
-    End Sub
-
-    Private Function Shown(Of T As Control)(ByVal uc As T) As T
-        frmHost.Controls.Add(uc)
-        frmHost.Show()
-        Application.DoEvents()
-        Return uc
-    End Function
+    Inherits UcDbFixture
 
     ' Loading picks the first row (Bookmark 0); picking by value and clearing go through the same
     ' combo, and each pick reaches the host with the side box already filled.
@@ -108,15 +83,7 @@ Public Class C1ControlTests
         Assert.That(uc.cmdMovNext.Enabled, [Is].False)
 
         uc.Tag = "Unsaved changes"
-        Using t As New Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                       f.DialogResult = DialogResult.No
-                                   Next
-                               End Sub
-            t.Start()
-            uc.cboMov.DroppedDown = True
-        End Using
+        StartDb.AnswerMsgBox(DialogResult.No, Sub() uc.cboMov.DroppedDown = True)
         Application.DoEvents()
         Assert.That(uc.cboMov.DroppedDown, [Is].False)
     End Sub

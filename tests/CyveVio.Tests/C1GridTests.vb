@@ -29,19 +29,16 @@ Public Class C1GridTests
     ' The panel rows paint in italics while the question before editing an inherited list waits.
     <Test>
     Public Sub PanelRows_PaintItalic_WhileTheEditQuestionWaits()
-        Dim frm As frmMain = StartDb.ShowMain()
-        Try
+        Using frm As frmMain = frmStarted("SC1")
             Dim uc As ucGrdPan = frm.ucGrdPan1
-            Dim sFr As String = StartDb.Exec(frm.cn, "SELECT GcItemID FROM GcItem WHERE GcID = 3 AND Ref = 'FR'").ToString
+            Dim sFr As String = oSql("SELECT GcItemID FROM GcItem WHERE GcID = 3 AND Ref = 'FR'").ToString
             uc.grdPan_Clear()
-            uc.grdPan_iLoad(0, "SC", "Edit the inherited panels?", frm.cn)
-            uc.grdPan_AddRow(sFr & ";1;2;0;;0;0;0;;", frm.cn)
+            uc.grdPan_iLoad(0, "SC", "Edit the inherited panels?", cn)
+            uc.grdPan_AddRow(sFr & ";1;2;0;;0;0;0;;", cn)
             Assert.That(PaintedFont(uc.grdPan, 0).Italic, [Is].True)
-            uc.grdPan_iLoad(0, "SC", "", frm.cn)
+            uc.grdPan_iLoad(0, "SC", "", cn)
             Assert.That(PaintedFont(uc.grdPan, 0).Italic, [Is].False)
-        Finally
-            StartDb.Done(frm)
-        End Try
+        End Using
     End Sub
 
     ''' <summary>The font cell (iRow, 1) gets when the inner grid paints it.</summary>

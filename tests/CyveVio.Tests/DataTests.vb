@@ -2,26 +2,11 @@ Imports CyveVio
 
 ''' <summary>
 ''' CyveVio's data layer: the modules' own routines on a database that basDb.cnOpenDb creates
-''' from the shipped schema in a temp folder (OleDb stand-in over SQLite).
+''' from the shipped schema in a temp folder (UcDbFixture; OleDb stand-in over SQLite).
 ''' </summary>
 <TestFixture>
 Public Class DataTests
-    Private sDir As String
-    Private cn As Object
-
-    <SetUp>
-    Public Sub SetUp()
-        sDir = IO.Path.Combine(IO.Path.GetTempPath(), "CyveVioData" & Guid.NewGuid.ToString("N"))
-        CyveVio.My.MySettings.Default.DbPath = IO.Path.Combine(sDir, "CyveVio.db")
-        CyveVio.My.MySettings.Default.Lng = "GBR"
-        cn = basDb.cnOpenDb()
-    End Sub
-
-    <TearDown>
-    Public Sub TearDown()
-        cn.Close()
-        IO.Directory.Delete(sDir, True)
-    End Sub
+    Inherits UcDbFixture
 
     <Test>
     Public Sub LngReturnTxt_FindsText_FallsBackToGbr_ThenMarksMissing()

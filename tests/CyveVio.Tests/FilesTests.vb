@@ -9,7 +9,7 @@ Public Class FilesTests
     Inherits UcDbFixture
 
     Private Function sFile(ByVal sName As String, Optional ByVal sText As String = "") As String
-        sFile = IO.Path.Combine(sDir, sName)
+        sFile = IO.Path.Combine(StartDb.sDir, sName)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sFile))
         IO.File.WriteAllText(sFile, sText)
     End Function
@@ -26,15 +26,15 @@ Public Class FilesTests
     Public Sub Files_ListsRowsAndFolderFiles_PreviewsAnImage_Opens_AndDeletesTheRows()
         Dim sPng As String = sFile("photo.png")
         Using bmp As New Bitmap(4, 4) : bmp.Save(sPng) : End Using
-        Dim sMark As String = IO.Path.Combine(sDir, "opened")
+        Dim sMark As String = IO.Path.Combine(StartDb.sDir, "opened")
         Dim sScript As String = sFile("open.sh", "#!/bin/sh" & vbLf & "touch '" & sMark & "'" & vbLf)
         Process.Start("chmod", "+x " & sScript).WaitForExit()
         AddRow(3, "Photo", sPng)
         AddRow(3, "Script", sScript)
         AddRow(4, "Other chart", sPng)
         sFile("adddir/AB12.pdf") : sFile("adddir/AB123.pdf") : sFile("adddir/AB12/sheet.txt") : sFile("adddir/AB12/Thumbs.db")
-        AddFolder(IO.Path.Combine(sDir, "adddir"), "SC")
-        AddFolder(IO.Path.Combine(sDir, "adddir"), "KS")
+        AddFolder(IO.Path.Combine(StartDb.sDir, "adddir"), "SC")
+        AddFolder(IO.Path.Combine(StartDb.sDir, "adddir"), "KS")
 
         Dim uc As ucFiles = Shown(New ucFiles)
         Assert.That(uc.sfileLoad("SC", 3, "AB/12", True, cn), [Is].EqualTo("Files *"))
@@ -86,7 +86,7 @@ Public Class FilesTests
     ' A folder that isn't there adds nothing; without rights New, Edit and Delete are hidden.
     <Test>
     Public Sub MissingFolder_AddsNothing_AndNoRightsHideTheButtons()
-        AddFolder(IO.Path.Combine(sDir, "gone"), "")
+        AddFolder(IO.Path.Combine(StartDb.sDir, "gone"), "")
         Dim uc As ucFiles = Shown(New ucFiles)
         Assert.That(uc.sfileLoad("SC", 3, "AB12", False, cn), [Is].EqualTo("Files"))
         Assert.That(uc.cmdFilesNew.Visible Or uc.cmdFilesEdit.Visible Or uc.cmdFilesDel.Visible, [Is].False)

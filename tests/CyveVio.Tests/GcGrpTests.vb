@@ -4,27 +4,16 @@ Imports C1.Win.C1TrueDBGrid
 ''' <summary>
 ''' The characteristics editor (ucGcGrp) on the main window's size chart 12: a code group "SC" of a
 ''' multi-select colour list, a required note, a yes/no, a length per size and a gauge per panel,
-''' on a database that basDb.cnOpenDb creates from the schema in a temp folder.
+''' on a database made from the schema in a temp folder (StartDb).
 ''' </summary>
 <TestFixture>
 Public Class GcGrpTests
-    Private sDir As String
     Private frm As frmMain
     Private uc As ucGcGrp
 
-    Private Shared ReadOnly wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-
-    Private Shared Function Query(ByVal cn As Object, ByVal sSql As String) As Object
-        Return Activator.CreateInstance(GetType(basDb).Assembly.GetType("System.Data.OleDb.OleDbCommand"), sSql, cn).ExecuteReader()
-    End Function
-
     <SetUp>
     Public Sub SetUp()
-        sDir = IO.Path.Combine(IO.Path.GetTempPath(), "CyveVioGcGrp" & Guid.NewGuid.ToString("N"))
-        CyveVio.My.MySettings.Default.DbPath = IO.Path.Combine(sDir, "CyveVio.db")
-        CyveVio.My.MySettings.Default.Lng = "GBR"
-        Dim cn As Object = basDb.cnOpenDb()
-        For Each sSql As String In {
+        frm = StartDb.ShowMain(String.Join("; ", {
             "INSERT INTO Gc (GcID, Ref, Descr) VALUES (19, 'SITE_SZ', 'Sizes'), (20, 'SITE_CLR', 'Colours')",
             "INSERT INTO GcItem (GcID, Ref, Descr) VALUES (19, 'S', 'Small'), (19, 'M', 'Medium'), (20, 'RED', 'Red'), (20, 'BLUE', 'Blue'), (20, 'BLACK', 'Black')",
             "INSERT INTO Gc (GcID, Ref, Descr, TypeInf, MultSel, Req, MultSz, MultPan, MK6Info) VALUES (21, 'CLR', 'Colour', 2, '1', '0', '0', '0', 'SITE_CLR'), " &
@@ -35,31 +24,18 @@ Public Class GcGrpTests
             "INSERT INTO ScKs (ScKsID, GrmCmp, SzID1, SzID2) SELECT 12, 'SC', s.GcItemID, m.GcItemID FROM GcItem s, GcItem m WHERE s.Ref = 'S' AND m.Ref = 'M'",
             "INSERT INTO PanRef (ScKsID, GrmCmp, PanNum, PanID) SELECT 12, 'SC', GcItemID, GcItemID FROM GcItem WHERE GcID = 3 AND Ref IN ('FR', 'BK')",
             "INSERT INTO ScGc (ScID, Type, Line, Info) VALUES (12, 'G', 0, ';22;hello#;23;Y'), (12, 'S', 0, ';24;10;24;11')",
-            "INSERT INTO KsGc (KsID, Type, Line, Info) VALUES (5, 'G', 0, ';22;own')"}
-            Query(cn, sSql).Close()
-        Next
-        cn.Close()
-        frm = New frmMain
-        frm.Show()
-        uc = frm.ucGcGrp1
-        frm.tabGroups.SelectedTab = CType(uc.Parent, TabPage)
-        Application.DoEvents()
+            "INSERT INTO KsGc (KsID, Type, Line, Info) VALUES (5, 'G', 0, ';22;own')"}))
+        uc = StartDb.OnTab(frm.ucGcGrp1)
     End Sub
 
     <TearDown>
     Public Sub TearDown()
-        frm.Close()
-        frm.Dispose()
-        IO.Directory.Delete(sDir, True)
+        StartDb.Done(frm)
     End Sub
 
     ''' <summary>A left click on cell (iRow, iCol) of split iSplit, as the inner grid gets it.</summary>
     Private Sub ClickCell(ByVal grd As C1TrueDBGrid, ByVal iRow As Integer, ByVal iCol As Integer, Optional ByVal iSplit As Integer = 1)
-        Dim dgv As DataGridView = grd.Controls.OfType(Of DataGridView).First
-        Dim rc As Rectangle = dgv.GetCellDisplayRectangle(iSplit * grd.Columns.Count + iCol, iRow, False)
-        For Each iMsg As Integer In {&H201, &H202}
-            wndProc.Invoke(dgv, New Object() {Message.Create(dgv.Handle, iMsg, New IntPtr(1), New IntPtr(rc.Left + 3 + (rc.Top + 3) * 65536))})
-        Next
+        GrdUser.Click(grd.Controls.OfType(Of DataGridView).First, iSplit * grd.Columns.Count + iCol, iRow)
         Application.DoEvents()
     End Sub
 
@@ -71,26 +47,6 @@ Public Class GcGrpTests
         ClickCell(grd, iRow, 4)
     End Sub
 
-    ''' <summary>Runs act, answering each message box it shows with r; returns how many it showed.</summary>
-    Private Function Answering(ByVal r As DialogResult, ByVal act As Action) As Integer
-        Dim shown As New HashSet(Of Form)
-        Using t As New Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                       f.DialogResult = r
-                                       shown.Add(f)
-                                   Next
-                               End Sub
-            t.Start()
-            act()
-        End Using
-        Return shown.Count
-    End Function
-
-    Private Function Column(ByVal grd As C1TrueDBGrid, ByVal iCol As Integer) As String()
-        Return Enumerable.Range(0, grd.RowCount).Select(Function(i) grd(i, iCol).ToString).ToArray
-    End Function
-
     Private Function Captions(ByVal grd As C1TrueDBGrid) As String()
         Return Enumerable.Range(4, grd.Columns.Count - 5).Where(Function(i) grd.Splits(1).DisplayColumns(i).Visible).Select(Function(i) grd.Columns(i).Caption).ToArray
     End Function
@@ -99,15 +55,15 @@ Public Class GcGrpTests
     ' statement's own values win and the chart's show as inherited (column 3 "SC").
     <Test>
     Public Sub Load_ShowsTheRecordsValues_AndMarksInheritedOnes()
-        Assert.That(Column(uc.grdGcGrp, 2), [Is].EqualTo({"Colour", "Note", "Washable"}))
-        Assert.That(Column(uc.grdGcGrp, 4), [Is].EqualTo({"", "hello", "Yes"}))
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 2), [Is].EqualTo({"Colour", "Note", "Washable"}))
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 4), [Is].EqualTo({"", "hello", "Yes"}))
         Assert.That(Captions(uc.grdGcGrpSz), [Is].EqualTo({"S", "M"}))
         Assert.That(Captions(uc.grdGcGrpPan), [Is].EqualTo({"BK", "FR"}))
         Assert.That({uc.grdGcGrpSz(0, 4), uc.grdGcGrpSz(0, 5)}, [Is].EqualTo({"10", "11"}))
 
         uc.Load_GrdsWithInherit("SC;12|KS;5", 2, 2, "", "INIT")
-        Assert.That(Column(uc.grdGcGrp, 4), [Is].EqualTo({"", "own", "Yes"}))
-        Assert.That(Column(uc.grdGcGrp, 3), [Is].EqualTo({"", "", "SC"}))
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 4), [Is].EqualTo({"", "own", "Yes"}))
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 3), [Is].EqualTo({"", "", "SC"}))
         Assert.That({uc.grdGcGrpSz(0, 3), uc.grdGcGrpSz(0, 4)}, [Is].EqualTo({"SC", "10"}))
     End Sub
 
@@ -116,13 +72,13 @@ Public Class GcGrpTests
     Public Sub CellClick_OpensTheList_TickedItemsAreSaved()
         Open(uc.grdGcGrp, 0)
         Assert.That(uc.tabPg.SelectedIndex, [Is].EqualTo(1))
-        Assert.That(Column(uc.grdSel, 1), [Is].EqualTo({"BLACK", "BLUE", "RED"}))
+        Assert.That(GrdUser.Cells(uc.grdSel, 1), [Is].EqualTo({"BLACK", "BLUE", "RED"}))
         ClickCell(uc.grdSel, 0, 1, 0)
         ClickCell(uc.grdSel, 2, 1, 0)
         uc.cmdSave.PerformClick()
         Assert.That(uc.tabPg.SelectedIndex, [Is].EqualTo(0))
-        Assert.That(Column(uc.grdGcGrp, 4).Take(2), [Is].EqualTo({"Black", "Red"}))
-        Assert.That(Column(uc.grdGcGrp, 2).Take(2), [Is].EqualTo({"Colour", "Colour"}))
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 4).Take(2), [Is].EqualTo({"Black", "Red"}))
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 2).Take(2), [Is].EqualTo({"Colour", "Colour"}))
     End Sub
 
     ' Job 2: typed text (';' is refused), Save-and-next to the yes/no, the type-ahead finds "N" and
@@ -137,14 +93,14 @@ Public Class GcGrpTests
         uc.grdTxt(0, 0) = "typed"
         uc.cmdSaveNext.PerformClick()
         Assert.That(uc.grdSel.Visible, [Is].True)
-        Assert.That(Column(uc.grdSel, 1), [Is].EqualTo({"N", "Y"}))
+        Assert.That(GrdUser.Cells(uc.grdSel, 1), [Is].EqualTo({"N", "Y"}))
 
         uc.grdSel.Row = 1
         GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(uc.grdSel, New Object() {New KeyPressEventArgs("n"c)})
         Assert.That(uc.grdSel.Row, [Is].EqualTo(0))
         ClickCell(uc.grdSel, uc.grdSel.Row, 1, 0)
         Assert.That(uc.tabPg.SelectedIndex, [Is].EqualTo(0))
-        Assert.That(Column(uc.grdGcGrp, 4), [Is].EqualTo({"", "typed", "No"}))
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 4), [Is].EqualTo({"", "typed", "No"}))
 
         Open(uc.grdGcGrp, 2)
         uc.cmdSavePrev.PerformClick()
@@ -162,7 +118,7 @@ Public Class GcGrpTests
         Assert.That(uc.tabPg.SelectedIndex, [Is].EqualTo(1))
         Assert.That(uc.grdYItem(0, 4), [Is].EqualTo("No"))
         uc.cmdClearSel.PerformClick()
-        Assert.That(Column(uc.grdSel, 2), [Is].EqualTo({"0", "0"}))
+        Assert.That(GrdUser.Cells(uc.grdSel, 2), [Is].EqualTo({"0", "0"}))
         Assert.That(uc.grdYItem(0, 4), [Is].Empty)
         uc.cmdCancel.PerformClick()
         Assert.That(uc.tabPg.SelectedIndex, [Is].EqualTo(0))
@@ -173,8 +129,8 @@ Public Class GcGrpTests
     <Test>
     Public Sub NumberList_OnePickPerPanel()
         Open(uc.grdGcGrpPan, 0)
-        Assert.That(Column(uc.grdSel, 1), [Is].EqualTo({"7", "12", "14"}))
-        Assert.That(Column(uc.grdYItem, 2), [Is].EqualTo({"BK", "FR"}))
+        Assert.That(GrdUser.Cells(uc.grdSel, 1), [Is].EqualTo({"7", "12", "14"}))
+        Assert.That(GrdUser.Cells(uc.grdYItem, 2), [Is].EqualTo({"BK", "FR"}))
         ClickCell(uc.grdSel, 1, 1, 0)
         Assert.That(uc.grdYItem.Row, [Is].EqualTo(1))
         ClickCell(uc.grdSel, 2, 1, 0)
@@ -188,14 +144,10 @@ Public Class GcGrpTests
         Open(uc.grdGcGrp, 2)
         ClickCell(uc.grdSel, 0, 1, 0)
         frm.ucStdCmd1.cmdSave.PerformClick()
-        Dim cn As Object = basDb.cnOpenDb()
-        Dim dr As Object = Query(cn, "SELECT Info FROM ScGc WHERE ScID = 12 AND Type = 'G'")
-        dr.Read()
-        Assert.That(dr.Item(0), [Is].EqualTo(";22;hello#;23;N"))
-        cn.Close()
+        Assert.That(StartDb.Exec(frm.cn, "SELECT Info FROM ScGc WHERE ScID = 12 AND Type = 'G'"), [Is].EqualTo(";22;hello#;23;N"))
         uc.set_gc_ClearAll()
         frm.ShowList(12)
-        Assert.That(Column(uc.grdGcGrp, 4), [Is].EqualTo({"", "hello", "No"}))
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 4), [Is].EqualTo({"", "hello", "No"}))
         Assert.That({uc.grdGcGrpSz(0, 4), uc.grdGcGrpSz(0, 5)}, [Is].EqualTo({"10", "11"}))
     End Sub
 
@@ -208,14 +160,8 @@ Public Class GcGrpTests
         uc.grdTxt(0, 0) = sLong
         uc.cmdSave.PerformClick()
         uc.save_Grds("SC", 12, 2, 2, "")
-        Dim cn As Object = basDb.cnOpenDb()
-        Dim dr As Object = Query(cn, "SELECT Line, Info FROM ScGc WHERE ScID = 12 AND Type = 'G' ORDER BY Line")
-        Dim iLens As New List(Of Integer)
-        While dr.Read()
-            iLens.Add(dr.Item(1).ToString.Length)
-        End While
-        cn.Close()
-        Assert.That(iLens.Count, [Is].EqualTo(2))
+        Dim iLens() As Integer = Array.ConvertAll(StartDb.Exec(frm.cn, "SELECT group_concat(LENGTH(Info)) FROM ScGc WHERE ScID = 12 AND Type = 'G'").ToString.Split(","c), AddressOf Integer.Parse)
+        Assert.That(iLens.Length, [Is].EqualTo(2))
         Assert.That(iLens, [Has].All.LessThanOrEqualTo(1024))
         uc.Load_GrdsWithInherit("SC;12", 2, 2, "", "")
         Assert.That(uc.grdGcGrp(1, 4), [Is].EqualTo(sLong))
@@ -242,7 +188,7 @@ Public Class GcGrpTests
     Public Sub RequiredLeftEmpty_IsRefused()
         Open(uc.grdGcGrp, 1)
         uc.grdTxt(0, 0) = ""
-        Assert.That(Answering(DialogResult.OK, Sub() uc.cmdSave.PerformClick()), [Is].EqualTo(1))
+        Assert.That(StartDb.Answered(DialogResult.OK, Sub() uc.cmdSave.PerformClick()).Count, [Is].EqualTo(1))
         Assert.That(uc.tabPg.SelectedIndex, [Is].EqualTo(1))
         Assert.That(uc.grdGcGrp(1, 4), [Is].EqualTo("hello"))
     End Sub
@@ -255,7 +201,7 @@ Public Class GcGrpTests
         uc.grdTxt(0, 0) = "20"
         uc.grdYItem.Row = 1
         uc.grdTxt(0, 0) = "21"
-        Assert.That(Answering(DialogResult.Yes, Sub() uc.cmdSave.PerformClick()), [Is].EqualTo(1))
+        Assert.That(StartDb.Answered(DialogResult.Yes, Sub() uc.cmdSave.PerformClick()).Count, [Is].EqualTo(1))
         Assert.That({uc.grdGcGrpSz(0, 3), uc.grdGcGrpSz(0, 4), uc.grdGcGrpSz(0, 5)}, [Is].EqualTo({"", "20", "21"}))
     End Sub
 End Class

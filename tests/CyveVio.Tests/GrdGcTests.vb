@@ -23,9 +23,8 @@ Public Class GrdGcTests
     <Test>
     Public Sub ValuesGrid_AddPickTypeCutPasteInsert_ReadsBackWhatItShows()
         frm = StartDb.ShowMain()
-        Dim uc As ucGrdGc = frm.ucGrdGc1
+        Dim uc As ucGrdGc = StartDb.OnTab(frm.ucGrdGc1)
         Dim g As C1TrueDBGrid = uc.grdGc
-        frm.tabGroups.SelectedTab = CType(uc.Parent, TabPage)
         Assert.That({g.Columns(3).Caption, g.Columns(4).Caption, g.Columns(5).Caption}, [Is].EqualTo({"12 gauge", "14 gauge", "7 gauge"}))
         uc.grdGc_Clear()
         uc.set_grdGc_AddRow(0, ItemID(3, "FR"), ItemID(7, "14") & ";5")
@@ -71,43 +70,3 @@ Public Class GrdGcTests
         Assert.That(uc.grdGc_get_Single_Value(True, "FR;DF", "A"), [Is].EqualTo("1"))
     End Sub
 End Class
-
-''' <summary>The user at a grid of the stand-in: a pick from a column's dropdown, typing into a cell.</summary>
-Friend Module GrdUser
-    Private ReadOnly wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-    Private ReadOnly dialogKey As Reflection.MethodInfo = GetType(DataGridView).GetMethod("ProcessDialogKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-
-    Friend Function Cells(ByVal g As C1TrueDBGrid, ByVal iCol As Integer) As String()
-        Return Enumerable.Range(0, g.RowCount).Select(Function(i) g(i, iCol).ToString).ToArray
-    End Function
-
-    ''' <summary>Goes to the cell (split 0 for Ref and Descr) and starts editing it.</summary>
-    Private Function Enter(ByVal g As C1TrueDBGrid, ByVal iRow As Integer, ByVal iCol As Integer) As DataGridView
-        Enter = g.Controls.OfType(Of DataGridView).First
-        g.SplitIndex = If(iCol < 3, 0, 1)
-        g.Row = iRow
-        g.Col = iCol
-        Application.DoEvents()
-        Enter.BeginEdit(True)
-    End Function
-
-    ''' <summary>Types s into the cell and presses Tab.</summary>
-    Friend Sub Type(ByVal g As C1TrueDBGrid, ByVal iRow As Integer, ByVal iCol As Integer, ByVal s As String)
-        Dim dgv As DataGridView = Enter(g, iRow, iCol)
-        dgv.EditingControl.Text = s
-        dialogKey.Invoke(dgv, New Object() {Keys.Tab})
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Opens the dropdown of column 1 in row iRow, clicks its row iItem, then presses Enter.</summary>
-    Friend Sub Pick(ByVal g As C1TrueDBGrid, ByVal dd As C1TrueDBDropdown, ByVal iRow As Integer, ByVal iItem As Integer)
-        Dim dgv As DataGridView = Enter(g, iRow, 1)
-        Dim ddv As DataGridView = dd.Controls.OfType(Of DataGridView).First
-        Dim rc As Rectangle = ddv.GetCellDisplayRectangle(0, iItem, False)
-        For Each iMsg As Integer In {&H201, &H202}
-            wndProc.Invoke(ddv, New Object() {Message.Create(ddv.Handle, iMsg, New IntPtr(1), New IntPtr(rc.Left + 3 + (rc.Top + 3) * 65536))})
-        Next
-        dialogKey.Invoke(dgv, New Object() {Keys.Enter})
-        Application.DoEvents()
-    End Sub
-End Module

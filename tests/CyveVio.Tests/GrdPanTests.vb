@@ -20,9 +20,7 @@ Public Class GrdPanTests
             "SELECT 12, 'SC', 0, f.GcItemID, 7, '2', '1', b.GcItemID, 'T', g.GcItemID, r.GcItemID FROM GcItem f, GcItem b, GcItem g, GcItem r " &
             "WHERE f.Ref = 'FR' AND b.Ref = 'BK' AND g.Ref = '12' AND r.Ref = '1' AND r.GcID = 5; " &
             "INSERT INTO PanRef (ScKsID, GrmCmp, PanNum, PanID, NumPan, Split) SELECT 12, 'SC', 1, GcItemID, '1', '0' FROM GcItem WHERE Ref = 'BK'")
-        uc = frm.ucGrdPan1
-        frm.tabGroups.SelectedTab = CType(uc.Parent, TabPage)
-        Application.DoEvents()
+        uc = StartDb.OnTab(frm.ucGrdPan1)
     End Sub
 
     <TearDown>

@@ -19,17 +19,12 @@ Public Class GrdSclTests
         StartDb.Done(frm)
     End Sub
 
-    Private Function Shown(ByVal uc As ucGrdScl) As C1TrueDBGrid
-        frm.tabGroups.SelectedTab = CType(uc.Parent, TabPage)
-        Return uc.grdScl
-    End Function
-
     ' Job 2, mode 0: rows added and picked, sorted by position, the first cut and pasted lower, a
     ' row inserted below it; a row reads back with the scaler's code (D), not its name (NW).
     <Test>
     Public Sub Group_AddPickSortCutPasteInsert_ReadsRowsBack()
         Dim uc As ucGrdScl = frm.ucGrdScl1
-        Dim g As C1TrueDBGrid = Shown(uc)
+        Dim g As C1TrueDBGrid = StartDb.OnTab(uc).grdScl
         Assert.That(uc.lblScl.Text, [Is].EqualTo(frm.tabGroups.SelectedTab.Text))
         uc.set_grdScl_AddRow(0, "C", "")
         uc.set_grdScl_AddRow(1, "D", "")
@@ -54,7 +49,7 @@ Public Class GrdSclTests
     ' refused; a factor that is no number becomes 0; a saved chart reports the bad tolerance row.
     <Test>
     Public Sub TolerancesFactorsSearch_CheckValuesPerMode()
-        Dim g As C1TrueDBGrid = Shown(frm.ucGrdSclTol)
+        Dim g As C1TrueDBGrid = StartDb.OnTab(frm.ucGrdSclTol).grdScl
         GrdUser.Pick(g, frm.ucGrdSclTol.cboScl, 0, 1)
         GrdUser.Type(g, 0, 4, "-0.5")
         Assert.That(StartDb.AnswerMsgBox(DialogResult.OK, Sub() GrdUser.Type(g, 0, 5, "-1")), [Is].EqualTo("Error"))
@@ -65,12 +60,12 @@ Public Class GrdSclTests
         Assert.That(frm.ucGrdSclTol.sGrdScl_ValidateForSave(), [Is].EqualTo("There is an error with the following scalers: C" & vbNewLine))
         Assert.That(StartDb.AnswerMsgBox(DialogResult.OK, Sub() frm.ucStdCmd1.cmdSave.PerformClick()), [Is].EqualTo("Error"))
 
-        g = Shown(frm.ucGrdSclFact)
+        g = StartDb.OnTab(frm.ucGrdSclFact).grdScl
         frm.ucGrdSclFact.set_grdScl_AddRow(0, "B", "1;2.5")
         GrdUser.Type(g, 0, 4, "x")
         Assert.That(GrdUser.Cells(g, 4), [Is].EqualTo({"0", "2.5", "", ""}))
 
-        g = Shown(frm.ucGrdSclSea)
+        g = StartDb.OnTab(frm.ucGrdSclSea).grdScl
         frm.ucGrdSclSea.set_grdScl_AddRow(0, "D", "5;")
         frm.ucGrdSclSea.grdScl_TidyAfterAdd()
         Assert.That(StartDb.AnswerMsgBox(DialogResult.OK, Sub() GrdUser.Type(g, 0, 4, "3")), [Is].EqualTo("Error"))
@@ -82,7 +77,7 @@ Public Class GrdSclTests
     ' one empty is taken (the first pair then covers every length).
     <Test>
     Public Sub RefusesADuplicateScaler_AndTakesLength2WithLength1Empty()
-        Dim g As C1TrueDBGrid = Shown(frm.ucGrdSclTol)
+        Dim g As C1TrueDBGrid = StartDb.OnTab(frm.ucGrdSclTol).grdScl
         frm.ucGrdSclTol.set_grdScl_AddRow(0, "A", "0;-1;1")
         frm.ucGrdSclTol.grdScl_TidyAfterAdd()
         Assert.That(StartDb.AnswerMsgBox(DialogResult.OK, Sub() GrdUser.Type(g, 1, 1, "a")), [Is].EqualTo("Error"))

@@ -22,10 +22,7 @@ Public Class PedalTests
         Dim sFile As String = Path.GetTempFileName()
         File.WriteAllLines(sFile, sReports)
         Environment.SetEnvironmentVariable(Setting, "05F3:00FF:" & sFile)
-        TestUserFolder.SavedSettings(sPedal)
-        Dim main As frmMain = AppForms.Forms.frmMain
-        main.Show()
-        Return main
+        Return MainWindow.Start(sPedal)
     End Function
 
     Private Shared Function Field(ByVal main As frmMain, ByVal sName As String) As Object

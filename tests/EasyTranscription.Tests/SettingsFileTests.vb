@@ -10,8 +10,7 @@ Public Class SettingsFileTests
 
     <SetUp>
     Public Sub FolderWithoutSettings()
-        TestUserFolder.FirstRun()
-        Directory.CreateDirectory(Path.Combine(TestUserFolder.Brasaza, "EasyTranscription"))
+        TestUserFolder.NoSettings()
     End Sub
 
     <Test>

@@ -56,8 +56,7 @@ Public Class SettingsFormTests
 
     <Test>
     Public Sub CloseBeforeAnySaveAsksFirst()
-        TestUserFolder.FirstRun()
-        Directory.CreateDirectory(Path.Combine(TestUserFolder.Brasaza, "EasyTranscription"))
+        TestUserFolder.NoSettings()
         Using steps As New DialogSteps
             steps.On(Of frmInitialInput)(Sub(f)
                                              f.optKeyboardMedia.Checked = True

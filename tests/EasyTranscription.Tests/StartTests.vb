@@ -36,10 +36,15 @@ Public Class TestUserFolder
         If Directory.Exists(Brasaza) Then Directory.Delete(Brasaza, True)
     End Sub
 
-    ''' <summary>A later run: settings saved for the pedal type through the program's module.</summary>
-    Public Shared Sub SavedSettings(ByVal sPedal As String)
+    ''' <summary>The program's folder, empty: no settings saved yet.</summary>
+    Public Shared Sub NoSettings()
         FirstRun()
         Directory.CreateDirectory(Path.Combine(Brasaza, "EasyTranscription"))
+    End Sub
+
+    ''' <summary>A later run: settings saved for the pedal type through the program's module.</summary>
+    Public Shared Sub SavedSettings(ByVal sPedal As String)
+        NoSettings()
         Dim g As New basStruc.struc_Settings_Global
         Dim p() As basStruc.struc_Settings_Peddle = Nothing
         basStrucCode.struc_Settings_Load(g, p, sPedal)
