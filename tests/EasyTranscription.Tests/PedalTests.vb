@@ -21,8 +21,10 @@ Public Class PedalTests
     Private Shared Function Start(ByVal sPedal As String, ParamArray sReports() As String) As frmMain
         Dim sFile As String = Path.GetTempFileName()
         File.WriteAllLines(sFile, sReports)
+        TestUserFolder.SavedSettings(sPedal)
         Environment.SetEnvironmentVariable(Setting, "05F3:00FF:" & sFile)
-        Return MainWindow.Start(sPedal)
+        AppForms.Forms.frmMain.Show()
+        Return AppForms.Forms.frmMain
     End Function
 
     Private Shared Function Field(ByVal main As frmMain, ByVal sName As String) As Object

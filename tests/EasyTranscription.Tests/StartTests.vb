@@ -36,10 +36,22 @@ Public Class TestUserFolder
         If Directory.Exists(Brasaza) Then Directory.Delete(Brasaza, True)
     End Sub
 
-    ''' <summary>The program's folder, empty: no settings saved yet.</summary>
+    ''' <summary>
+    ''' The state after a first run whose user accepted the licence agreement and then closed the
+    ''' pedal choice: the program's folder exists, no settings are saved yet.
+    ''' </summary>
     Public Shared Sub NoSettings()
         FirstRun()
-        Directory.CreateDirectory(Path.Combine(Brasaza, "EasyTranscription"))
+        Using steps As New DialogSteps
+            steps.On(Of frmLicence)(Sub(f)
+                                        f.chkRead.Checked = True
+                                        f.cmdContinue.PerformClick()
+                                    End Sub)
+            steps.On(Of frmInitialInput)(Sub(f) f.Close())
+            AppForms.Forms.frmMain.Show()
+            Assert.AreEqual(0, steps.Left)
+        End Using
+        DropForms()
     End Sub
 
     ''' <summary>A later run: settings saved for the pedal type through the program's module.</summary>
