@@ -24,10 +24,21 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' A click on the headings that the user confirmed, or a Yes to the edit question: the chart's
-    ''' panels change, as picking a division changes the chart.
+    ''' A click on the headings that the user confirmed calls for the chart's panels: the user gives
+    ''' their Refs, ";"-separated, in place of the diagram (a form this program lacks).
     ''' </summary>
-    Private Sub ucGrdPan1_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles ucGrdPan1.ucGrdPan_grdPan_HeadClick, ucGrdPan1.ucGrdPan_grdPan_NoInherit
+    Private Sub ucGrdPan1_HeadClick(ByVal sender As Object, ByVal e As EventArgs) Handles ucGrdPan1.ucGrdPan_grdPan_HeadClick
+        Dim sPan As String = InputBox(lngReturnTxt(My.Settings.Lng, 454, cn), tabGrdPan.Text, ucGrdPan1.grdPan_Get_Refs())
+        If sPan = "" Then Exit Sub
+        ucGrdPan1.grdPan_bUpdatePanels(sPan, cn)
+        ucGrdPan1_Changed(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' The panels given, or a Yes to the edit question: the chart's panels change, as picking a
+    ''' division changes the chart.
+    ''' </summary>
+    Private Sub ucGrdPan1_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles ucGrdPan1.ucGrdPan_grdPan_NoInherit
         ucMov1.Tag = lngReturnTxt(My.Settings.Lng, 462, cn)
         ucStdCmd1.ucStdCmdState("Maintain", 2)
     End Sub

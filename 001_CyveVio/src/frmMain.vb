@@ -27,6 +27,9 @@ Partial Public Class frmMain
     ''' <summary>The size chart shown (0 = none) and its Ref.</summary>
     Friend iScID As Integer
     Friend sScRef As String = ""
+    ''' <summary>The chart's Nos and division as stored, which copy_SizeChart keys the copy on.</summary>
+    Private iScNos As Integer
+    Private sScDvn As String = ""
 
     Friend WithEvents ucStdCmd1 As New ucStdCmd
     Friend WithEvents ucMov1 As New ucMov
@@ -94,12 +97,14 @@ Partial Public Class frmMain
 
         iScID = iID
         sScRef = ""
-        cmd = New OleDb.OleDbCommand("SELECT Sc.Ref, Dvn.DvnID FROM Sc INNER JOIN Dvn ON Sc.Dvn = Dvn.Ref WHERE Sc.ScID = ?", cn)
+        cmd = New OleDb.OleDbCommand("SELECT Sc.Ref, Dvn.DvnID, Sc.Nos, Sc.Dvn FROM Sc INNER JOIN Dvn ON Sc.Dvn = Dvn.Ref WHERE Sc.ScID = ?", cn)
         cmd.Parameters.AddWithValue("@ScID", iID)
         dr = cmd.ExecuteReader
         While dr.Read
             sScRef = dr(0).ToString
             iDvnID = dr(1)
+            iScNos = dr(2)
+            sScDvn = dr(3).ToString
         End While
         dr.Close()
         bShowing = True
@@ -109,6 +114,7 @@ Partial Public Class frmMain
         ucMov1.enableMovButtons()
         If iID = 0 Then
             ucStdCmd1.ucStdCmdState("Maintain", 3)
+            ucStdCmd1.ucStdCmdState("Add", 1)
         Else
             ucStdCmd1.ucStdCmdState("Maintain", 2)
         End If
@@ -126,20 +132,74 @@ Partial Public Class frmMain
         ucStdCmd1.ucStdCmdState("Maintain", 2)
     End Sub
 
-    Private Sub ucStdCmd1_Save(ByVal Sender As Object, ByVal e As EventArgs, ByVal bExit As Boolean) Handles ucStdCmd1.ucStdCmdSave
+    ''' <summary>
+    ''' Writes the chart shown, or with none shown a new one under the Ref the user gives (none given:
+    ''' nothing is written, returns False), with the sizes typed on the Sizes tab. The groups save
+    ''' theirs into it, then the division picked is written.
+    ''' </summary>
+    Private Function bSaveSc() As Boolean
         Dim cmd As OleDb.OleDbCommand
-        If iScID > 0 Then
-            RaiseEvent RecordSaving()
-            If ucCboGc1.GetcboGC_SelectedValue > 0 Then
-                cmd = New OleDb.OleDbCommand("UPDATE Sc SET Dvn = ?, UpdTime = ? WHERE ScID = ?", cn)
-                cmd.Parameters.AddWithValue("@Dvn", ucCboGc1.GetcboGC_Text)
-                cmd.Parameters.AddWithValue("@UpdTime", Format(Now, "yyyy/MM/dd HH:mm:ss"))
-                cmd.Parameters.AddWithValue("@ScID", iScID)
-                cmd.ExecuteReader.Close()
-            End If
-            ucMov1.Tag = ""
-            ucStdCmd1.ucStdCmdState("Maintain", 3)
+        Dim dr As OleDb.OleDbDataReader
+        If iScID = 0 Then
+            sScRef = sAskRef("Add")
+            If sScRef = "" Then Return False
+            cmd = New OleDb.OleDbCommand("INSERT INTO Sc (Dvn, GrmCmp, Ref, Nos, UsrID, UpdTime, CreTime) VALUES (?, 'SC', ?, ?, ?, ?, ?)", cn)
+            cmd.Parameters.AddWithValue("@Dvn", If(ucCboGc1.GetcboGC_SelectedValue > 0, ucCboGc1.GetcboGC_Text, sDvn(co_sArea, sDvnSec)))
+            cmd.Parameters.AddWithValue("@Ref", sScRef)
+            cmd.Parameters.AddWithValue("@Nos", ucSzRef1.ucSzRef_iGetNos())
+            cmd.Parameters.AddWithValue("@UsrID", co_iUsrID)
+            cmd.Parameters.AddWithValue("@UpdTime", Format(Now, "yyyy/MM/dd HH:mm:ss"))
+            cmd.Parameters.AddWithValue("@CreTime", Format(Now, "yyyy/MM/dd HH:mm:ss"))
+            cmd.ExecuteReader.Close()
+            dr = New OleDb.OleDbCommand("SELECT MAX(ScID) FROM Sc", cn).ExecuteReader
+            If dr.Read Then iScID = dr(0)
+            dr.Close()
         End If
+        RaiseEvent RecordSaving()
+        If ucCboGc1.GetcboGC_SelectedValue > 0 Then
+            cmd = New OleDb.OleDbCommand("UPDATE Sc SET Dvn = ?, UpdTime = ? WHERE ScID = ?", cn)
+            cmd.Parameters.AddWithValue("@Dvn", ucCboGc1.GetcboGC_Text)
+            cmd.Parameters.AddWithValue("@UpdTime", Format(Now, "yyyy/MM/dd HH:mm:ss"))
+            cmd.Parameters.AddWithValue("@ScID", iScID)
+            cmd.ExecuteReader.Close()
+        End If
+        Return True
+    End Function
+
+    ''' <summary>The Ref the user gives for the toolbar's action sTag ("" when none).</summary>
+    Private Function sAskRef(ByVal sTag As String) As String
+        Return InputBox(lngReturnTxt(My.Settings.Lng, 216, cn), lngReturnTxtStrTag(My.Settings.Lng, sTag, cn)).Trim
+    End Function
+
+    ''' <summary>After each save the chart is shown again, so the next edit can be saved.</summary>
+    Private Sub ucStdCmd1_Save(ByVal Sender As Object, ByVal e As EventArgs, ByVal bExit As Boolean) Handles ucStdCmd1.ucStdCmdSave
+        If bSaveSc() Then ShowList(iScID)
+        If bExit Then Close()
+    End Sub
+
+    ''' <summary>Saves, then adds a history entry as the history tab's New does.</summary>
+    Private Sub ucStdCmd1_SaveHist(ByVal Sender As Object, ByVal e As EventArgs, ByVal bExit As Boolean) Handles ucStdCmd1.ucStdCmdSaveHist
+        If bSaveSc() Then
+            ucHist1_New(Sender, e)
+            ShowList(iScID)
+        End If
+        If bExit Then Close()
+    End Sub
+
+    ''' <summary>Saves the chart under a new Ref; its history tells the old one.</summary>
+    Private Sub ucStdCmd1_SaveAs(ByVal Sender As Object, ByVal e As EventArgs, ByVal bExit As Boolean) Handles ucStdCmd1.ucStdCmdSaveAs
+        Dim sRef As String = sAskRef("SaveAs")
+        If sRef <> "" AndAlso bSaveSc() Then
+            rename_SizeChart(iScID, sScRef, sRef, co_iUsrID, cn)
+            ShowList(iScID)
+        End If
+        If bExit Then Close()
+    End Sub
+
+    ''' <summary>Copies the chart as stored (its panels, characteristics and texts, and a history entry for the copy) and shows the copy.</summary>
+    Private Sub ucStdCmd1_SaveCopy(ByVal Sender As Object, ByVal e As EventArgs, ByVal bExit As Boolean) Handles ucStdCmd1.ucStdCmdSaveCopy
+        Dim sRef As String = sAskRef("Copy")
+        If sRef <> "" Then ShowList(copy_SizeChart(iScID, sScRef, sRef, iScNos, sScDvn, co_iUsrID, True, cn))
         If bExit Then Close()
     End Sub
 

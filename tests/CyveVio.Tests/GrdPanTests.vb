@@ -130,8 +130,33 @@ Public Class GrdPanTests
         Key(0, 1, "")
         Key(1, 4, "3")
         Assert.That({uc.grdPan.Row, uc.grdPan(1, 4)}, [Is].EqualTo({0, "1"}))
+        Dim sBK As String = uc.grdPan(1, 0)
         frm.ucStdCmd1.cmdSave.PerformClick()
-        Assert.That(Query("SELECT group_concat(PanID) FROM PanRef"), [Is].EqualTo(uc.grdPan(1, 0)))
+        Assert.That(Query("SELECT group_concat(PanID) FROM PanRef"), [Is].EqualTo(sBK))
+    End Sub
+
+    ' Job 5: after a Save the chart shows again, so an edit made after it is written by the next Save.
+    <Test>
+    Public Sub SecondSave_WritesTheEditMadeAfterTheFirst()
+        Key(1, 4, "3")
+        frm.ucStdCmd1.cmdSave.PerformClick()
+        Key(1, 4, "4")
+        frm.ucStdCmd1.cmdSave.PerformClick()
+        Assert.That(Query("SELECT NumPan FROM PanRef WHERE ScKsID = 12 AND PanNum = 1"), [Is].EqualTo("4"))
+    End Sub
+
+    Private Sub ClickHeading()
+        Dim dgv As DataGridView = uc.grdPan.Controls.OfType(Of DataGridView).First
+        GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, New Object() {New DataGridViewCellMouseEventArgs(1, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))})
+    End Sub
+
+    ' Job 6: a confirmed click on the headings asks for the chart's panels; Save writes the list given.
+    <Test>
+    Public Sub HeadClick_AsksForThePanels_AndSaveWritesThem()
+        StartDb.sAnswer("Yes|OK", "BK;SL", AddressOf ClickHeading)
+        Assert.That(uc.grdPan_Get_Refs(), [Is].EqualTo("BK;SL"))
+        frm.ucStdCmd1.cmdSave.PerformClick()
+        Assert.That(Query("SELECT group_concat(Ref, ';') FROM (SELECT g.Ref FROM PanRef p INNER JOIN GcItem g ON p.PanID = g.GcItemID WHERE ScKsID = 12 ORDER BY PanNum)"), [Is].EqualTo("BK;SL"))
     End Sub
 
     ' A confirmed click on the headings, with the edit question of an inherited list answered Yes,
@@ -143,11 +168,9 @@ Public Class GrdPanTests
         AddHandler uc.ucGrdPan_grdPan_NoInherit, Sub() sEvents &= "N"
         uc.grdPan_Clear()
         uc.grdPan_iLoad(12, "SC", "Edit the inherited panels?", frm.cn)
-        Dim dgv As DataGridView = uc.grdPan.Controls.OfType(Of DataGridView).First
-        Dim click As Action = Sub() GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, New Object() {New DataGridViewCellMouseEventArgs(1, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))})
-        StartDb.AnswerMsgBox(DialogResult.No, click)
+        StartDb.AnswerMsgBox(DialogResult.No, AddressOf ClickHeading)
         Assert.That(sEvents & frm.ucMov1.Tag, [Is].Empty)
-        StartDb.AnswerMsgBox(DialogResult.Yes, click)
+        StartDb.AnswerMsgBox(DialogResult.Yes, AddressOf ClickHeading)
         Assert.That(sEvents, [Is].EqualTo("NH"))
         Assert.That(frm.ucMov1.Tag, [Is].Not.Empty)
         Assert.That(Key(1, 4, "3"), [Is].Null)

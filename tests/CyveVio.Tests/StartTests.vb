@@ -27,4 +27,20 @@ Public Class StartTests
         Assert.That(frm.ucMov1.get_cboMov_Text, [Is].EqualTo("CARDIGAN"))
         frm.Close()
     End Sub
+
+    ' A new user's first chart: with none shown, Save asks its Ref; the sizes typed give its Nos,
+    ' the user's division its Dvn, and the navigator lists it.
+    <Test>
+    Public Sub Save_OnANewDatabase_MakesTheFirstChart()
+        Dim frm As frmMain = StartDb.ShowMain()
+        Assert.That(StartDb.sAnswer("Cancel", Nothing, Sub() frm.ucStdCmd1.cmdSave.PerformClick()), [Is].EqualTo("Add"))
+        Assert.That(StartDb.Exec(frm.cn, "SELECT COUNT(*) FROM Sc"), [Is].EqualTo(0))
+        StartDb.OnTab(frm.ucSzRef1).grdSz(0, 0) = "S"
+        frm.ucSzRef1.grdSz(1, 0) = "M"
+        StartDb.sAnswer("OK", "JUMPER", Sub() frm.ucStdCmd1.cmdSave.PerformClick())
+        Assert.That(StartDb.Exec(frm.cn, "SELECT Ref || Nos || Dvn FROM Sc WHERE ScID = ?", frm.iScID), [Is].EqualTo("JUMPER2MAIN"))
+        Assert.That(frm.ucMov1.get_cboMov_Text, [Is].EqualTo("JUMPER"))
+        Assert.That(frm.ucStdCmd1.cmdSaveAs.Enabled)
+        frm.Close()
+    End Sub
 End Class

@@ -104,4 +104,27 @@ Public Class StdCmdTests
         frm.ucStdCmd1.cmdClose.PerformClick()
         Assert.That(frm.Visible, [Is].False)
     End Sub
+
+    ' Save copy: the copy of the stored chart, under the Ref given, has its panels and a history
+    ' entry, and is shown.
+    <Test>
+    Public Sub SaveCopy_ShowsTheCopyWithThePanels()
+        Dim iSource As Integer = frm.iScID
+        StartDb.Exec(frm.cn, "INSERT INTO PanRef (ScKsID, GrmCmp, PanNum, PanID, NumPan, Split) SELECT ?, 'SC', 0, GcItemID, '1', '0' FROM GcItem WHERE Ref = 'BK'", iSource)
+        Assert.That(StartDb.sAnswer("OK", "CARD2", Sub() frm.ucStdCmd1.cmdSaveCopy.PerformClick()), [Is].EqualTo("Copy"))
+        Assert.That({frm.sScRef, frm.ucMov1.get_cboMov_Text}, [Is].EqualTo({"CARD2", "CARD2"}))
+        Assert.That(frm.iScID, [Is].Not.EqualTo(iSource))
+        Assert.That(StartDb.Exec(frm.cn, "SELECT COUNT(*) FROM PanRef WHERE ScKsID = ?", frm.iScID), [Is].EqualTo(1))
+        Assert.That(frm.ucHist1.txtHistDescr.Text, [Is].EqualTo("Copied from CARDIGAN"))
+    End Sub
+
+    ' Save as: the chart shown takes the Ref given, and its history tells the old one.
+    <Test>
+    Public Sub SaveAs_RenamesTheChart()
+        Dim iID As Integer = frm.iScID
+        Assert.That(StartDb.sAnswer("OK", "CARD3", Sub() frm.ucStdCmd1.cmdSaveAs.PerformClick()), [Is].EqualTo("Save as"))
+        Assert.That(StartDb.Exec(frm.cn, "SELECT Ref FROM Sc WHERE ScID = ?", iID), [Is].EqualTo("CARD3"))
+        Assert.That({frm.iScID, frm.ucMov1.get_cboMov_Text}, [Is].EqualTo({iID, "CARD3"}))
+        Assert.That(frm.ucHist1.txtHistDescr.Text, [Is].EqualTo("Renamed from CARDIGAN"))
+    End Sub
 End Class

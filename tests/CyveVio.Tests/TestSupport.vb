@@ -103,17 +103,19 @@ Friend Module StartDb
     ''' <summary>
     ''' Runs act; the modal window it opens (MsgBox, InputBox, a file or print dialog) gets sText in its
     ''' text fields (unless Nothing) and is left by its button sButton, a second after it opened (a file
-    ''' dialog clicked while it still lists its folder hangs under Mono). Returns the window's title,
-    ''' "" when none opened.
+    ''' dialog clicked while it still lists its folder hangs under Mono). sButton "Yes|OK" leaves two
+    ''' windows in turn. Returns the last window's title, "" when none opened.
     ''' </summary>
     Friend Function sAnswer(ByVal sButton As String, ByVal sText As String, ByVal act As Action) As String
         Dim sTitle As String = ""
+        Dim qButtons As New Queue(Of String)(sButton.Split("|"c))
         Dim tmr As New Timer With {.Interval = 1000}
         AddHandler tmr.Tick,
             Sub()
                 Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
                 If frm Is Nothing Then Return
-                tmr.Stop()
+                sButton = qButtons.Dequeue
+                If qButtons.Count = 0 Then tmr.Stop()
                 sTitle = frm.Text
                 Dim lst As List(Of Control) = AllControls(frm)
                 If sText IsNot Nothing Then lst.Where(Function(c) c.GetType Is GetType(TextBox) Or c.GetType Is GetType(ComboBox)).ToList.ForEach(Sub(c) c.Text = sText)
