@@ -285,6 +285,7 @@ Public Class ucFiles
             cmdFilesOpen.Enabled = False
             cmdFilesDel.Enabled = False
             cmdFilesEdit.Enabled = False
+            pictFiles.Visible = False
         Else
             ' Edit and delete are enabled for any row here; filesPreview narrows this on the next
             ' row change.

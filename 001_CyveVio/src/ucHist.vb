@@ -99,6 +99,7 @@ Public Class ucHist
 
         ' Returns "History", or "History * " when entries exist.
         sHistLoad = "History"
+        txtHistDescr.Value = ""
         If grdHist.RowCount > 0 Then
             sHistLoad = sHistLoad + " * "
             txtHistDescr.Value = grdHist(grdHist.Row, grdHist.Columns.Count - 1).ToString

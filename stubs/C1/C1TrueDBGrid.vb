@@ -284,9 +284,14 @@ Namespace C1.Win.C1TrueDBGrid
             End Try
         End Sub
 
+        ''' <summary>The first row a new binding makes current raises RowColChange, as the bound grid does.</summary>
         Friend Overrides Sub RowsChanged()
             mRow = Math.Max(0, Math.Min(mRow, RowCount - 1))
             SyncCurrentCell()
+            If NewBinding And RowCount > 0 Then
+                NewBinding = False
+                RaiseEvent RowColChange(Me, New RowColChangeEventArgs(-1))
+            End If
         End Sub
 
         Private Sub Grid_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)

@@ -104,6 +104,8 @@ Namespace C1.Win.C1TrueDBGrid
         Friend Sync As Integer
         ''' <summary>Set when the edited cell is already stored, so the inner grid's push is passed over.</summary>
         Friend SkipPush As Boolean
+        ''' <summary>Set by a new binding until a row of it is current.</summary>
+        Friend NewBinding As Boolean
         Private mHold As Integer
         Private mStoreNo As Integer
         Private mColumns As C1DataColumnCollection
@@ -240,6 +242,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         ''' <summary>Leaves the bound data: the columns stay, rows are added with AddRow.</summary>
         Public Sub SetDataBinding()
+            NewBinding = True
             If Bound Then
                 Table = New DataTable("Rows")
                 Bound = False
@@ -273,6 +276,7 @@ Namespace C1.Win.C1TrueDBGrid
             If Not bHoldFields Then mColumns.Clear()
             Table = oTable
             Bound = True
+            NewBinding = True
             If Not bHoldFields Then
                 For Each oField As DataColumn In oTable.Columns
                     Dim oColumn As New C1DataColumn

@@ -92,4 +92,18 @@ Public Class FilesTests
         Assert.That(uc.cmdFilesNew.Visible Or uc.cmdFilesEdit.Visible Or uc.cmdFilesDel.Visible, [Is].False)
         Assert.That(uc.cmdFilesOpen.Visible And Not uc.cmdFilesOpen.Enabled, [Is].True)
     End Sub
+
+    ' A chart's one attached image is previewed as soon as the files are loaded; a chart without
+    ' files loaded next shows none.
+    <Test>
+    Public Sub OneAttachedImage_IsPreviewedAfterTheLoad_AndGoesWithTheNextChart()
+        Dim sPng As String = sFile("photo.png")
+        Using bmp As New Bitmap(4, 4) : bmp.Save(sPng) : End Using
+        AddRow(3, "Photo", sPng)
+        Dim uc As ucFiles = Shown(New ucFiles)
+        Assert.That(uc.sfileLoad("SC", 3, "AB12", True, cn), [Is].EqualTo("Files *"))
+        Assert.That(uc.pictFiles.Visible And uc.pictFiles.Image IsNot Nothing, [Is].True)
+        uc.sfileLoad("SC", 4, "CD34", True, cn)
+        Assert.That(uc.pictFiles.Visible, [Is].False)
+    End Sub
 End Class

@@ -57,4 +57,15 @@ Public Class HistTests
         Assert.That(uc.txtHistDescr.Text, [Is].Empty)
         Assert.That(uc.cmdHistNew.Visible Or uc.cmdHistPrint.Visible Or uc.cmdPrintThis.Visible, [Is].False)
     End Sub
+
+    ' A chart without entries, loaded after one with an entry, leaves the text pane empty.
+    <Test>
+    Public Sub ChartWithoutEntries_AfterOneWithAnEntry_LeavesThePaneEmpty()
+        AddEntry(1, "2024/03/01 09:00:00", "first")
+        Dim uc As ucHist = Shown(New ucHist)
+        uc.sHistLoad("SC", "1", True, True, cn)
+        Assert.That(uc.txtHistDescr.Text, [Is].EqualTo("first"))
+        Assert.That(uc.sHistLoad("SC", "2", True, True, cn), [Is].EqualTo("History"))
+        Assert.That(uc.txtHistDescr.Text, [Is].Empty)
+    End Sub
 End Class
