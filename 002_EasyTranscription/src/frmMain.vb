@@ -350,13 +350,15 @@ Public Class frmMain
 
             If iPromptReply = MsgBoxResult.Yes Then
                 TextControl1.ResetContents()
+                pub_sDocumentFileName = ""
+                Me.Text = "www.dictation-pad.example - " & pub_sDocumentFileName
             End If
 
         Else
             TextControl1.ResetContents()
+            pub_sDocumentFileName = ""
+            Me.Text = "www.dictation-pad.example - " & pub_sDocumentFileName
         End If
-        pub_sDocumentFileName = ""
-        Me.Text = "www.dictation-pad.example - " & pub_sDocumentFileName
 
     End Sub
 
@@ -1361,7 +1363,7 @@ Public Class frmMain
 
     ''' <summary>
     ''' Completion callback of BeginRead. It runs on the thread that finishes the read, not through
-    ''' a timer's SynchronizingObject, and it updates the player and the editor directly.
+    ''' a timer's SynchronizingObject, and it updates the player directly.
     ''' </summary>
     Private Sub GetInputReportData(ByVal ar As IAsyncResult)
 
@@ -1446,9 +1448,6 @@ Public Class frmMain
 
 
                 End Select
-
-
-                TextControl1.Text = TextControl1.Text & sTemp & " " & Now.ToShortTimeString & vbCrLf
 
             End If
 

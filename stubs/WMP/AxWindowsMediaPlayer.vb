@@ -1,7 +1,7 @@
 ' Stands in for the Windows Media Player ActiveX control (AxInterop.WMPLib.dll). A renderer: it
 ' plays no sound, it keeps the position on a clock while playing, reports playState and status,
 ' reads the duration from a WAV file's RIFF header (else 0) and raises PositionChange and
-' StatusChange. It draws the status and a progress bar.
+' StatusChange on the control's thread. It draws the status and a progress bar.
 Namespace AxWMPLib
 
     Public Class _WMPOCXEvents_PositionChangeEvent
@@ -96,7 +96,9 @@ Namespace AxWMPLib
             mBase = value
             If mClock.IsRunning Then mClock.Restart()
             Invalidate()
-            RaiseEvent PositionChange(Me, New _WMPOCXEvents_PositionChangeEvent(dOld, value))
+            Dim args As New _WMPOCXEvents_PositionChangeEvent(dOld, value)
+            ' The ActiveX control raises its events on the thread that owns it.
+            If InvokeRequired Then BeginInvoke(Sub() RaiseEvent PositionChange(Me, args)) Else RaiseEvent PositionChange(Me, args)
         End Sub
 
         ''' <summary>Plays or pauses the loaded file; with no file there is nothing to play.</summary>
@@ -127,7 +129,7 @@ Namespace AxWMPLib
 
         Private Sub OnStatusChange()
             Invalidate()
-            RaiseEvent StatusChange(Me, EventArgs.Empty)
+            If InvokeRequired Then BeginInvoke(Sub() RaiseEvent StatusChange(Me, EventArgs.Empty)) Else RaiseEvent StatusChange(Me, EventArgs.Empty)
         End Sub
 
         ''' <summary>Seconds of sound in a WAV file: the data chunk's size over the fmt chunk's byte rate.</summary>

@@ -52,6 +52,14 @@ Friend Module MainWindow
     Public Sub Tick(ByVal t As Timer)
         GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t, New Object() {EventArgs.Empty})
     End Sub
+
+    ''' <summary>Runs the message loop until the condition holds or the milliseconds have passed.</summary>
+    Public Sub Pump(ByVal bDone As Func(Of Boolean), ByVal iMs As Integer)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until bDone() OrElse sw.ElapsedMilliseconds > iMs
+            Application.DoEvents()
+        Loop
+    End Sub
 End Module
 
 ''' <summary>The editor's jobs through frmMain's buttons: files, clipboard, undo, preview, menu.</summary>
@@ -112,14 +120,21 @@ Public Class EditorTests
     End Sub
 
     <Test>
-    Public Sub NewDeclinedKeepsTheText()
+    Public Sub NewDeclinedKeepsTheTextAndItsFile()
+        Dim sFile As String = UserFile("doc.txt")
         mMain.TextControl1.Text = "keep me"
         Using steps As New DialogSteps
+            steps.On(Of Form)(ChooseFile(sFile, 1))
+            mMain.cmdSave.PerformClick()
             steps.Answer(DialogResult.No, "Confirm Action")
             mMain.cmdNew.PerformClick()
+            ' Saving again asks to keep the same file name.
+            steps.Answer(DialogResult.Yes, "Confirm Action")
+            mMain.cmdSave.PerformClick()
             Assert.AreEqual(0, steps.Left)
         End Using
         Assert.AreEqual("keep me", mMain.TextControl1.Text)
+        StringAssert.EndsWith(sFile, mMain.Text)
     End Sub
 
     <Test>

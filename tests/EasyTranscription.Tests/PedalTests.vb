@@ -17,13 +17,20 @@ Public Class PedalTests
         TestUserFolder.DropForms()
     End Sub
 
-    ''' <summary>Plugs in a pedal that sends these reports, then starts the program.</summary>
+    ''' <summary>
+    ''' Plugs in a pedal that sends these reports, then starts the program and loads a 2:05 sound
+    ''' file, paused. The tests poll the pedal through Tick: the program would poll it until it
+    ''' ends, also while later tests run the message loop.
+    ''' </summary>
     Private Shared Function Start(ByVal sPedal As String, ParamArray sReports() As String) As frmMain
         Dim sFile As String = Path.GetTempFileName()
         File.WriteAllLines(sFile, sReports)
         TestUserFolder.SavedSettings(sPedal)
         Environment.SetEnvironmentVariable(Setting, "05F3:00FF:" & sFile)
         AppForms.Forms.frmMain.Show()
+        CType(Field(AppForms.Forms.frmMain, "tmrContinuousDataCollect"), Timers.Timer).Stop()
+        AppForms.Forms.frmMain.AxWindowsMediaPlayer1.URL = Wav(125)
+        AppForms.Forms.frmMain.AxWindowsMediaPlayer1.Ctlcontrols.pause()
         Return AppForms.Forms.frmMain
     End Function
 
@@ -81,10 +88,10 @@ Public Class PedalTests
     End Sub
 
     <Test>
-    Public Sub ReportsPlayThenATapBackSkipsOnceAndPauses()
+    Public Sub ReportsPlayThenATapBackSkipsOnceAndPausesLeavingTheText()
         Dim main As frmMain = Start("IN-USB-2", "000200", "000100", "000000")
-        main.AxWindowsMediaPlayer1.URL = Environment.GetEnvironmentVariable(Setting).Substring(10)
         main.AxWindowsMediaPlayer1.Ctlcontrols.currentPosition = 30
+        main.TextControl1.Text = "Dear Sir"
 
         Tick(main, "OnDataCollect")
         Assert.AreEqual(WMPLib.WMPPlayState.wmppsPlaying, main.AxWindowsMediaPlayer1.playState)
@@ -93,6 +100,27 @@ Public Class PedalTests
 
         Assert.AreEqual(WMPLib.WMPPlayState.wmppsPaused, main.AxWindowsMediaPlayer1.playState)
         Assert.AreEqual(30 - 5, main.AxWindowsMediaPlayer1.Ctlcontrols.currentPosition, 0.5)
+        Assert.AreEqual("Dear Sir", main.TextControl1.Text)
+    End Sub
+
+    <Test>
+    Public Sub AReleaseSixSecondsAfterPlayReachesThePlayerThroughTheReadTimeout()
+        Dim main As frmMain = Start("IN-USB-2", "000200", "000000 6000")
+        Tick(main, "OnDataCollect")
+        Tick(main, "OnDataCollect")
+        ' The program's own 5 s read timeout closes the pedal; the next poll opens it again.
+        Pump(Function() Not CBool(Field(main, "myDeviceDetected")), 6000)
+        Tick(main, "OnDataCollect")
+        Pump(Function() main.AxWindowsMediaPlayer1.playState <> WMPLib.WMPPlayState.wmppsPlaying, 2000)
+        Assert.AreEqual(WMPLib.WMPPlayState.wmppsPaused, main.AxWindowsMediaPlayer1.playState)
+        Assert.Greater(main.AxWindowsMediaPlayer1.Ctlcontrols.currentPosition, 4)
+    End Sub
+
+    <Test>
+    Public Sub TheStatusLabelCountsWhileThePedalPlays()
+        Tick(Start("IN-USB-2", "000200"), "OnDataCollect")
+        Pump(Function() AppForms.Forms.frmMain.lblPlayStatus.Text.Contains("0:02"), 4000)
+        Assert.AreEqual("Playing : 0:02 of 2:05", AppForms.Forms.frmMain.lblPlayStatus.Text)
     End Sub
 
     <Test>

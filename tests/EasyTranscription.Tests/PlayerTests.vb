@@ -40,10 +40,7 @@ Public Class PlayerTests
         mMain.AxWindowsMediaPlayer1.Ctlcontrols.play()
         Assert.AreEqual("Playing : 1:01 of 2:05", mMain.lblPlayStatus.Text)
         ' Timerplay ticks once a second while playing.
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        Do While mMain.lblPlayStatus.Text.Contains("1:01") AndAlso sw.ElapsedMilliseconds < 3000
-            Application.DoEvents()
-        Loop
+        Pump(Function() Not mMain.lblPlayStatus.Text.Contains("1:01"), 3000)
         Assert.AreEqual("Playing : 1:02 of 2:05", mMain.lblPlayStatus.Text)
     End Sub
 End Class
