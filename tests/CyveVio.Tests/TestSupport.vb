@@ -20,6 +20,8 @@ Friend Module StartDb
         CyveVio.My.MySettings.Default.DbPath = IO.Path.Combine(sDir, "CyveVio.db")
         CyveVio.My.MySettings.Default.Lng = "GBR"
         Dim cn As Object = basDb.cnOpenDb()
+        ' Mono's file dialog opens on the desktop and stops on a message when that folder is missing.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", sDir)
         If sSql <> "" Then Exec(cn, sSql)
         Return cn
     End Function

@@ -4,7 +4,8 @@ Imports AppForms = EasyTranscription.My.MyProject
 
 ''' <summary>
 ''' Points LocalApplicationData (under Mono: XDG_DATA_HOME) at a temporary folder for every test
-''' of the project, so no test reads or writes the real user's settings.
+''' of the project, so no test reads or writes the real user's settings. The desktop (XDG_DESKTOP_DIR)
+''' is that folder too: Mono's file dialog opens there and stops on a message when it is missing.
 ''' </summary>
 <SetUpFixture>
 Public Class TestUserFolder
@@ -14,6 +15,7 @@ Public Class TestUserFolder
     Public Sub UseTemporaryFolder()
         s_sDir = Path.Combine(Path.GetTempPath(), "EasyTranscription.Tests." & Guid.NewGuid().ToString("N"))
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", s_sDir)
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Directory.CreateDirectory(s_sDir).FullName)
     End Sub
 
     <OneTimeTearDown>
