@@ -348,17 +348,12 @@ Public Class frmMain
             Dim iPromptReply As Integer = MsgBox("Are you sure you want to clear the current document?", _
              MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "Confirm Action")
 
-            If iPromptReply = MsgBoxResult.Yes Then
-                TextControl1.ResetContents()
-                pub_sDocumentFileName = ""
-                Me.Text = "www.dictation-pad.example - " & pub_sDocumentFileName
-            End If
+            If iPromptReply <> MsgBoxResult.Yes Then Exit Sub
 
-        Else
-            TextControl1.ResetContents()
-            pub_sDocumentFileName = ""
-            Me.Text = "www.dictation-pad.example - " & pub_sDocumentFileName
         End If
+        TextControl1.ResetContents()
+        pub_sDocumentFileName = ""
+        Me.Text = "www.dictation-pad.example - " & pub_sDocumentFileName
 
     End Sub
 
