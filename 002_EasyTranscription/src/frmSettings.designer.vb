@@ -235,7 +235,6 @@ Partial Class frmSettings
         'txtFMultipleSkipInterval
         '
         Me.txtFMultipleSkipInterval.Location = New System.Drawing.Point(596, 169)
-        Me.txtFMultipleSkipInterval.MaxLength = 1
         Me.txtFMultipleSkipInterval.Name = "txtFMultipleSkipInterval"
         Me.txtFMultipleSkipInterval.Size = New System.Drawing.Size(35, 20)
         Me.txtFMultipleSkipInterval.TabIndex = 65
@@ -243,7 +242,6 @@ Partial Class frmSettings
         'txtFMultipleSkipTime
         '
         Me.txtFMultipleSkipTime.Location = New System.Drawing.Point(544, 169)
-        Me.txtFMultipleSkipTime.MaxLength = 1
         Me.txtFMultipleSkipTime.Name = "txtFMultipleSkipTime"
         Me.txtFMultipleSkipTime.Size = New System.Drawing.Size(35, 20)
         Me.txtFMultipleSkipTime.TabIndex = 64
@@ -251,7 +249,6 @@ Partial Class frmSettings
         'txtFTimeToMultipleSkip
         '
         Me.txtFTimeToMultipleSkip.Location = New System.Drawing.Point(484, 168)
-        Me.txtFTimeToMultipleSkip.MaxLength = 1
         Me.txtFTimeToMultipleSkip.Name = "txtFTimeToMultipleSkip"
         Me.txtFTimeToMultipleSkip.Size = New System.Drawing.Size(35, 20)
         Me.txtFTimeToMultipleSkip.TabIndex = 63
@@ -259,7 +256,6 @@ Partial Class frmSettings
         'txtFSingleSkipTime
         '
         Me.txtFSingleSkipTime.Location = New System.Drawing.Point(426, 168)
-        Me.txtFSingleSkipTime.MaxLength = 1
         Me.txtFSingleSkipTime.Name = "txtFSingleSkipTime"
         Me.txtFSingleSkipTime.Size = New System.Drawing.Size(35, 20)
         Me.txtFSingleSkipTime.TabIndex = 62
@@ -267,7 +263,6 @@ Partial Class frmSettings
         'txtBMultipleSkipInterval
         '
         Me.txtBMultipleSkipInterval.Location = New System.Drawing.Point(596, 142)
-        Me.txtBMultipleSkipInterval.MaxLength = 1
         Me.txtBMultipleSkipInterval.Name = "txtBMultipleSkipInterval"
         Me.txtBMultipleSkipInterval.Size = New System.Drawing.Size(35, 20)
         Me.txtBMultipleSkipInterval.TabIndex = 61
@@ -286,7 +281,6 @@ Partial Class frmSettings
         'txtBMultipleSkipTime
         '
         Me.txtBMultipleSkipTime.Location = New System.Drawing.Point(544, 142)
-        Me.txtBMultipleSkipTime.MaxLength = 1
         Me.txtBMultipleSkipTime.Name = "txtBMultipleSkipTime"
         Me.txtBMultipleSkipTime.Size = New System.Drawing.Size(35, 20)
         Me.txtBMultipleSkipTime.TabIndex = 59
@@ -316,7 +310,6 @@ Partial Class frmSettings
         'txtBTimeToMultipleSkip
         '
         Me.txtBTimeToMultipleSkip.Location = New System.Drawing.Point(484, 141)
-        Me.txtBTimeToMultipleSkip.MaxLength = 1
         Me.txtBTimeToMultipleSkip.Name = "txtBTimeToMultipleSkip"
         Me.txtBTimeToMultipleSkip.Size = New System.Drawing.Size(35, 20)
         Me.txtBTimeToMultipleSkip.TabIndex = 56
@@ -335,7 +328,6 @@ Partial Class frmSettings
         'txtBSingleSkipTime
         '
         Me.txtBSingleSkipTime.Location = New System.Drawing.Point(426, 141)
-        Me.txtBSingleSkipTime.MaxLength = 1
         Me.txtBSingleSkipTime.Name = "txtBSingleSkipTime"
         Me.txtBSingleSkipTime.Size = New System.Drawing.Size(35, 20)
         Me.txtBSingleSkipTime.TabIndex = 54

@@ -496,7 +496,7 @@ Public Class frmSettings
         ' This runs last so visibility follows the loaded pedal type.
         frmSettings_ShowHideForPedalType()
     End Sub
-    Private Sub cboBKey_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub cboBKey_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cboBKey.Validating
         ' Rejects an empty key so every action keeps a key name.
         If cboBKey.Text = "" Then
             MsgBox("This value can not be empty", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Validation error")
@@ -505,14 +505,14 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub cboPPKey_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub cboPPKey_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cboPPKey.Validating
         If cboPPKey.Text = "" Then
             MsgBox("This value can not be empty", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Validation error")
             e.Cancel = True
         End If
     End Sub
 
-    Private Sub cboFKey_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub cboFKey_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cboFKey.Validating
         If cboFKey.Text = "" Then
             MsgBox("This value can not be empty", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Validation error")
             e.Cancel = True
@@ -523,7 +523,7 @@ Public Class frmSettings
     ''' The checks run in order: empty, then the exact text "0", then bCheckSingle. Only the literal
     ''' entry "0" is caught by the zero test.
     ''' </summary>
-    Private Sub txtBSingleSkipTime_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtBSingleSkipTime_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtBSingleSkipTime.Validating
         If txtBSingleSkipTime.Text = "" Then
             MsgBox("This value can not be empty", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Validation error")
             e.Cancel = True
@@ -541,6 +541,14 @@ Public Class frmSettings
 
 
     End Sub
+
+    ''' <summary>
+    ''' Mono validates every control, shown or not, when a form closes; the checks above run as the
+    ''' user leaves a box, as on Windows, so a close before any settings are loaded still closes.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return True
+    End Function
 
 #Region " Spell Checking "
 

@@ -55,6 +55,34 @@ Public Class SettingsFormTests
     End Sub
 
     <Test>
+    Public Sub EmptiedBackSkipIsReportedWhenTheUserClicksSaveAndNothingIsSaved()
+        TestUserFolder.SavedSettings("KEYBOARD")
+        Dim sBefore As String = File.ReadAllText(TestUserFolder.AppFile("EasyTranscription.settings"))
+        Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim bStaysOpen As Boolean
+        Using steps As New DialogSteps
+            steps.On(Of frmSettings)(Sub(f)
+                                         f.txtBSingleSkipTime.Focus()
+                                         f.txtBSingleSkipTime.Text = ""
+                                         ' A click on Save as the button gets it (WM_LBUTTONDOWN, WM_LBUTTONUP): the box loses focus first.
+                                         For Each iMsg As Integer In {&H201, &H202}
+                                             wndProc.Invoke(f.cmdSave, New Object() {Message.Create(f.cmdSave.Handle, iMsg, New IntPtr(1), New IntPtr(5 + 5 * 65536))})
+                                         Next
+                                     End Sub)
+            steps.Answer(DialogResult.OK, "Validation error")
+            steps.On(Of frmSettings)(Sub(f)
+                                         bStaysOpen = f.ActiveControl Is f.txtBSingleSkipTime
+                                         f.Close()
+                                     End Sub)
+            AppForms.Forms.frmSettings.ShowDialog()
+            Assert.AreEqual(0, steps.Left)
+        End Using
+
+        Assert.IsTrue(bStaysOpen)
+        Assert.AreEqual(sBefore, File.ReadAllText(TestUserFolder.AppFile("EasyTranscription.settings")))
+    End Sub
+
+    <Test>
     Public Sub CloseBeforeAnySaveAsksFirst()
         TestUserFolder.NoSettings()
         Using steps As New DialogSteps

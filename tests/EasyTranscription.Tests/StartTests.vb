@@ -77,7 +77,7 @@ End Class
 ''' <summary>
 ''' Acts on the dialogs a call under test opens modally. A Windows Forms timer ticks inside the
 ''' dialogs' own message loops; each step waits for a visible form it picks, then acts on it.
-''' After 20 s without a step, open dialogs are cancelled so that a test fails instead of hanging.
+''' After 20 s without a step, open dialogs are cancelled and named, so that a test fails instead of hanging.
 ''' </summary>
 Friend Class DialogSteps
     Implements IDisposable
@@ -85,6 +85,7 @@ Friend Class DialogSteps
     Private ReadOnly mSteps As New Queue(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Private WithEvents mTimer As New Timer With {.Interval = 100, .Enabled = True}
     Private mLast As Date = Date.Now
+    Private ReadOnly mLeftOpen As New List(Of String)
 
     Public Function [On](Of T As Form)(ByVal act As Action(Of T)) As DialogSteps
         Return Add(Function(f) TypeOf f Is T, Sub(f) act(DirectCast(f, T)))
@@ -115,6 +116,7 @@ Friend Class DialogSteps
             f.BeginInvoke(mSteps.Dequeue().Value, f)
         ElseIf (Date.Now - mLast).TotalSeconds > 20 Then
             For Each x As Form In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.Modal).ToList()
+                mLeftOpen.Add(x.Text)
                 x.DialogResult = DialogResult.Cancel
             Next
         End If
@@ -122,6 +124,7 @@ Friend Class DialogSteps
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mTimer.Dispose()
+        Assert.IsEmpty(mLeftOpen, "dialogs no step answered")
     End Sub
 End Class
 
