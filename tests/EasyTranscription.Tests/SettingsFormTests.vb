@@ -59,7 +59,7 @@ Public Class SettingsFormTests
         TestUserFolder.SavedSettings("KEYBOARD")
         Dim sBefore As String = File.ReadAllText(TestUserFolder.AppFile("EasyTranscription.settings"))
         Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Dim bStaysOpen As Boolean
+        Dim bFocusStaysInTheBox As Boolean
         Using steps As New DialogSteps
             steps.On(Of frmSettings)(Sub(f)
                                          f.txtBSingleSkipTime.Focus()
@@ -71,14 +71,14 @@ Public Class SettingsFormTests
                                      End Sub)
             steps.Answer(DialogResult.OK, "Validation error")
             steps.On(Of frmSettings)(Sub(f)
-                                         bStaysOpen = f.ActiveControl Is f.txtBSingleSkipTime
+                                         bFocusStaysInTheBox = f.ActiveControl Is f.txtBSingleSkipTime
                                          f.Close()
                                      End Sub)
             AppForms.Forms.frmSettings.ShowDialog()
             Assert.AreEqual(0, steps.Left)
         End Using
 
-        Assert.IsTrue(bStaysOpen)
+        Assert.IsTrue(bFocusStaysInTheBox)
         Assert.AreEqual(sBefore, File.ReadAllText(TestUserFolder.AppFile("EasyTranscription.settings")))
     End Sub
 
