@@ -450,8 +450,8 @@ Partial Module basFrmTran
         rs = cmd.ExecuteReader
         If rs.HasRows Then
             Do While rs.Read
-                sKsRef = rs.Item(0).ToString.Trim
-                sKsDescr = rs.Item(1).ToString.Trim
+                sKsRef = rs.Item(1).ToString.Trim
+                sKsDescr = rs.Item(2).ToString.Trim
             Loop
         Else
             sKsRef = iKsId.ToString
@@ -470,8 +470,8 @@ Partial Module basFrmTran
         rs = cmd.ExecuteReader
         If rs.HasRows Then
             Do While rs.Read
-                sScRef = rs.Item(0).ToString.Trim
-                sScDescr = rs.Item(1).ToString.Trim
+                sScRef = rs.Item(1).ToString.Trim
+                sScDescr = rs.Item(2).ToString.Trim
             Loop
         Else
             sScRef = iScId.ToString
@@ -529,6 +529,7 @@ Partial Module basFrmTran
             Do While rs.Read
                 sGId = rs.Item(0).ToString.Trim
             Loop
+            rs.Close()
             bFirst = True
         Else
             sGId = iGcID.ToString.Trim
