@@ -303,7 +303,7 @@ Partial Module basFrmTran
                     strucFbKsHdrPrt(iPanUsedCnt).a_30_WVal = strucFbKsHdr(iLoop).rWFin
                 End If
                 If iPanUsedCnt = 0 Then
-                    If sIncShRa = "0" Then
+                    If Not CDbl(sIncShRa) = 0 Then
                         strucFbKsHdrPrt(iPanUsedCnt).a_35_CWRatio = "C/W"
                     Else
                         strucFbKsHdrPrt(iPanUsedCnt).a_35_CWRatio = ""
@@ -381,13 +381,15 @@ Partial Module basFrmTran
                     strucFbKsHdrPrt(iLoop).a_45_StLenVal = (strucFbKsHdrPrt(iLoop).a_45_StLenVal & StrDup(iaL(8), " ")).Substring(0, iaL(8))
                     strucFbKsHdrPrt(iLoop).a_50_StLenUnit = (strucFbKsHdrPrt(iLoop).a_50_StLenUnit & StrDup(iaL(9), " ")).Substring(0, iaL(9))
                 Next iLoop
+                sDiffFb = strucFbKsHdr(0).sFbRef
+                If Len(sDiffFb) <= iaL(0) Then sDiffFb = (sDiffFb & StrDup(iaL(0), " ")).Substring(0, iaL(0))
                 ' Rows are picked by comparing each row's fabric ref with the body panel's. "*"
                 ' takes rows in the body fabric; any other value is a panel ref, and that panel's
                 ' row is taken only when its fabric differs.
                 Select Case vaParam(2)
                     Case "*"
                         For iLoop = 0 To UBound(strucFbKsHdrPrt) ' write out components
-                            If strucFbKsHdrPrt(iLoop).a_05_FbRef = strucFbKsHdr(0).sFbRef Then
+                            If strucFbKsHdrPrt(iLoop).a_05_FbRef = sDiffFb Then
                                 If Not sReturn = "" Then sReturn = sReturn & vbNewLine
                                 sReturn = sReturn & strucFbKsHdrPrt(iLoop).a_10_PanDesc & " "
                                 sReturn = sReturn & strucFbKsHdrPrt(iLoop).a_15_CPre & " "
@@ -404,7 +406,7 @@ Partial Module basFrmTran
                         Next iLoop
                     Case Else
                         For iLoop = 0 To UBound(strucFbKsHdrPrt) ' write out components
-                            If strucFbKsHdrPrt(iLoop).a_00_PanRef = vaParam(2) AndAlso Not strucFbKsHdrPrt(iLoop).a_05_FbRef = strucFbKsHdr(0).sFbRef Then
+                            If strucFbKsHdrPrt(iLoop).a_00_PanRef = vaParam(2) AndAlso Not strucFbKsHdrPrt(iLoop).a_05_FbRef = sDiffFb Then
                                 If Not sReturn = "" Then sReturn = sReturn & vbNewLine
                                 sReturn = sReturn & strucFbKsHdrPrt(iLoop).a_15_CPre & " "
                                 sReturn = sReturn & strucFbKsHdrPrt(iLoop).a_20_CVal & " "
