@@ -29,6 +29,7 @@ Partial Friend Module basFrmTran
                     iScID = CInt(rs(0))
                 Loop
             End If
+            rs.Close()
         End If
 
         If Not (iScID = 0) Then
@@ -146,7 +147,7 @@ Partial Friend Module basFrmTran
         sRefToFileName = sRefToFileName.Replace("|", "_")
         sRefToFileName = sRefToFileName.Replace(":", "_")
         sRefToFileName = sRefToFileName.Replace("*", "_")
-        sRefToFileName = sRefToFileName.Replace(Chr(22), "_")
+        sRefToFileName = sRefToFileName.Replace(Chr(34), "_")
         sRefToFileName = sRefToFileName.Replace("?", "_")
         sRefToFileName = sRefToFileName.Replace("<", "_")
         sRefToFileName = sRefToFileName.Replace(">", "_")
@@ -384,6 +385,7 @@ Start_Ks:
                             sTxtList &= rs(1).ToString.Trim
                         Loop
                     End If
+                    rs.Close()
 
                     bFirstTime = True
                     sSqlTemp = "SELECT Str.StrId, Str.Ref FROM Str WHERE Str.KsId = " & sKsIds(i)
@@ -405,6 +407,7 @@ Start_Ks:
                             sTxtList &= rs(1).ToString.Trim
                         Loop
                     End If
+                    rs.Close()
 
                 Next
                 Exit Sub
@@ -434,6 +437,7 @@ Start_Ks:
                                 sTxtList &= rs(1).ToString.Trim & " (" & rs(2).ToString.Trim & ")"
                             Loop
                         End If
+                        rs.Close()
                     Next
                 End If
                 sGrmCmp = "KS"
@@ -456,31 +460,37 @@ Start_Ks:
         sSqlTemp = "DELETE FROM ScSclDtl WHERE ScSclDtl.ScId = " & iScID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  ScGc : every record with ScGc.ScId = current ScId
         sSqlTemp = "DELETE FROM ScGc WHERE ScGc.ScId = " & iScID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  ScTxt : every record with ScTxt.ScId = current ScId
         sSqlTemp = "DELETE FROM ScTxt WHERE ScTxt.ScId = " & iScID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  ScKs : every record with ScKs.ScKsId = current ScId AND ScKs.GrmCmp = 'SC'
         sSqlTemp = "DELETE FROM ScKs WHERE ScKs.ScKsId = " & iScID.ToString & " AND ScKs.GrmCmp = 'SC'"
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  PanRef : every record with PanRef.ScKsId = current ScId AND PanRef.GrmCmp = 'SC'
         sSqlTemp = "DELETE FROM PanRef WHERE PanRef.ScKsId = " & iScID.ToString & " AND PanRef.GrmCmp = 'SC'"
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  SC : set all records with ScGraId = current ScId to 0
         sSqlTemp = "UPDATE SC SET Sc.ScGraId = 0 WHERE Sc.ScGraId = " & iScID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  SC : delete the particular record
         sSqlTemp = "DELETE FROM SC WHERE Sc.ScId = " & iScID.ToString
@@ -504,31 +514,37 @@ Start_Ks:
         sSqlTemp = "DELETE FROM KsShape WHERE KsShape.KsId = " & iKsID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  KsGc : every record with KsGc.KsId = current KsId
         sSqlTemp = "DELETE FROM KsGc WHERE KsGc.KsId = " & iKsID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  KsCom : every record with KsCom.KsId = current KsId
         sSqlTemp = "DELETE FROM KsCom WHERE KsCom.KsId = " & iKsID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  ScKs : every record with ScKs.ScKsId = current KsId AND ScKs.GrmCmp = 'KS'
         sSqlTemp = "DELETE FROM ScKs WHERE ScKs.ScKsId = " & iKsID.ToString & " AND ScKs.GrmCmp = 'KS'"
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  PanRef : every record with PanRef.ScKsId = current KsId AND PanRef.GrmCmp = 'KS'
         sSqlTemp = "DELETE FROM PanRef WHERE PanRef.ScKsId = " & iKsID.ToString & " AND PanRef.GrmCmp = 'KS'"
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  KS : set all records with KsGraId = current KsId to 0
         sSqlTemp = "UPDATE KS SET Ks.KsGraId = 0 WHERE Ks.KsGraId = " & iKsID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  KS : delete the particular record
         sSqlTemp = "DELETE FROM KS WHERE Ks.KsId = " & iKsID.ToString
@@ -547,6 +563,7 @@ Start_Ks:
         sSqlTemp = "DELETE FROM StrSeq WHERE StrSeq.StrID = " & iKrID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         sSqlTemp = "DELETE FROM Str WHERE Str.StrID = " & iKrID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
@@ -570,20 +587,24 @@ Start_Ks:
         sSqlTemp = "DELETE FROM RsStru WHERE RsStru.RsID = " & iRsID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         '  Rs can be directly to the global table of RsStruSz, wherein
         '  are collar and sleeve labels, required measurements, usually.
         sSqlTemp = "DELETE FROM RsStruSz WHERE RsStruSz.RsID = " & iRsID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         sSqlTemp = "DELETE FROM RsCom WHERE RsCom.RsID = " & iRsID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         sSqlTemp = "DELETE FROM RsGc WHERE RsGc.RsID = " & iRsID.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         ' Local trim ids are read before their RtStruTxt rows are deleted below, because the link
         ' from style to trim is lost once those rows are gone.
@@ -599,6 +620,7 @@ Start_Ks:
         sSqlTemp = "DELETE FROM RtStruTxt WHERE RtStruTxt.RsId = " & iRsID.ToString & " AND RtStruTxt.GorL = 'L'"
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
 
         sSqlTemp = "DELETE FROM Rs WHERE Rs.RsID = " & iRsID.ToString
@@ -622,12 +644,14 @@ Start_Ks:
         cmd = New OleDbCommand(sSqlTemp, cn)
         cmd.Parameters.AddWithValue("?", If(sGrmCmp, ""))
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         'AddFile has a field called GrmCmpID and GrmCmp
         sSqlTemp = "DELETE FROM AddFile WHERE AddFile.GrmCmpID = " & iID.ToString & " AND AddFile.GrmCmp = ?"
         cmd = New OleDbCommand(sSqlTemp, cn)
         cmd.Parameters.AddWithValue("?", If(sGrmCmp, ""))
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         sSqlTemp = "DELETE FROM RcntGrmCmp WHERE RcntGrmCmp.GrmCmpID = " & iID.ToString & " AND RcntGrmCmp.GrmCmp = ?"
         cmd = New OleDbCommand(sSqlTemp, cn)
@@ -684,6 +708,7 @@ Start_Ks:
         cmd.Parameters.AddWithValue("?", If(sDvnTo, ""))
         cmd.Parameters.AddWithValue("?", If(sNewRef, ""))
         rs = cmd.ExecuteReader()
+        rs.Close()
         ' The new row is found again by its reference, machine number and division. sMachNum must
         ' convert with CInt, and it must equal the MachNum copied from the source row, or the
         ' lookup will not find the new row.
@@ -695,6 +720,7 @@ Start_Ks:
             "RtStruComm.SectNum, RtStruComm.Descr FROM RtStruComm WHERE RtStruComm.RtStruId = " & iRtStruId.ToString
         cmd = New OleDbCommand(sSqlTemp, cn)
         rs = cmd.ExecuteReader()
+        rs.Close()
 
         sSqlTemp = "INSERT INTO RtStruSect (RtStruID, SectNum, SectID, YnId, Yn2nd, YnLen, YnEnd, " & _
            "YnStit, VorF, Cou, NumSect, NumRpt, FashNum1, FashCou1, FashNum2, FashCou2) SELECT " & copy_RtStruDtl.ToString & ", RtStruSect.SectNum, RtStruSect.SectID, RtStruSect.YnId, RtStruSect.Yn2nd, " & _
