@@ -29,6 +29,7 @@ Partial Module basFrmTran
         cmd.Parameters.AddWithValue("@Dvn", If(sDvnTo, String.Empty))
         cmd.Parameters.AddWithValue("@Ref", If(sNewRef, String.Empty))
         rs = cmd.ExecuteReader
+        rs.Close()
         ' The insert does not return the new fabric id, so it is read back by new reference and
         ' target division. This lookup must run after the insert and before the detail copies, and
         ' it relies on that pair naming only one fabric.
@@ -42,6 +43,7 @@ Partial Module basFrmTran
                " WHERE FbYn.FbId = " & iFbId.ToString
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         sSQL = "INSERT INTO FbPanSz (FbID, Pan, FbSz, YnLen)" & _
                " SELECT " & iNewFbId.ToString & ", FbPanSz.Pan, FbPanSz.FbSz, FbPanSz.YnLen" & _
@@ -49,6 +51,7 @@ Partial Module basFrmTran
                " WHERE FbPanSz.FbId = " & iFbId.ToString
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         sSQL = "INSERT INTO FbFactScl (FbID, Scl, FactType, Fact)" & _
                " SELECT " & iNewFbId.ToString & ", FbFactScl.Scl, FbFactScl.FactType, FbFactScl.Fact" & _
@@ -122,6 +125,7 @@ Partial Module basFrmTran
         cmd = New OleDbCommand(sSQL, cn)
         cmd.Parameters.AddWithValue("@Ref", If(sNewRef, String.Empty))
         rs = cmd.ExecuteReader
+        rs.Close()
 
         ' The copied row keeps Sc.Dvn and Sc.Nos from the source, but this lookup keys on sDvn and
         ' iNos. The caller must pass the source's division and Nos, or the new size chart will not
@@ -138,6 +142,7 @@ Partial Module basFrmTran
         ' from being copied, and the copied GrmCmp keeps the new rows marked 'SC'.
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         'insert into scgc
         sSQL = "INSERT INTO ScGc (ScID, Type, Line, Info) " & _
@@ -145,6 +150,7 @@ Partial Module basFrmTran
                 "FROM ScGc WHERE ScGc.ScId = " & iScId.ToString & ""
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         'insert into Panref 
         sSQL = "INSERT INTO PanRef (ScKsID, GrmCmp, PanNum, PanID, FbID, FbDescr, FbStLenDescr, NumPan, Split, EquPanID, RtStruID, PanStart, GaID, RouteID) " & _
@@ -152,6 +158,7 @@ Partial Module basFrmTran
                 "FROM PanRef WHERE PanRef.ScKsID = " & iScId.ToString & " AND PanRef.GrmCmp = 'SC'"
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         'insert into scTxt
         sSQL = "INSERT INTO ScTxt (ScID, TxtNum, Descr) " & _
@@ -159,6 +166,7 @@ Partial Module basFrmTran
                 "FROM ScTxt WHERE ScTxt.ScId = " & iScId.ToString & ""
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         'insert into scscldtl
         sSQL = "INSERT INTO ScSclDtl (ScID, SclPos, Scl, Fact, FactType, RTTypeID, ValSz1, ValSz2, ValSz3, ValSz4, ValSz5, ValSz6, ValSz7, ValSz8, ValSz9, ValSz10, ValSz11, ValSz12, ValSz13, ValSz14, ValSz15, ValSz16, ValSz17, ValSz18, ValSz19, ValSz20) " & _
@@ -166,6 +174,7 @@ Partial Module basFrmTran
                "FROM ScSclDtl WHERE ScSclDtl.ScId = " & iScId.ToString & ""
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
 
         'insert into CmpHist
@@ -333,6 +342,7 @@ Partial Module basFrmTran
         cmd = New OleDbCommand(sSQL, cn)
         cmd.Parameters.AddWithValue("@Ref", If(sNewRef, String.Empty))
         rs = cmd.ExecuteReader
+        rs.Close()
 
         ' Ks.Dvn and Ks.Nos come from the source, so sDvn and iNos must match them for this lookup
         ' to find the new statement.
@@ -346,6 +356,7 @@ Partial Module basFrmTran
         ' and PanRef.
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         'insert into ksgc
         sSQL = "INSERT INTO KsGc (KsID, Type, Line, Info)" & _
@@ -353,6 +364,7 @@ Partial Module basFrmTran
                " FROM KsGc WHERE KsGc.KsId = " & iKsId.ToString & ""
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         'insert into Panref 
         sSQL = "INSERT INTO PanRef (ScKsID, GrmCmp, PanNum, PanID, FbID, FbDescr, FbStLenDescr, NumPan, Split, EquPanID, RtStruID, PanStart, GaID, RouteID) " & _
@@ -360,12 +372,14 @@ Partial Module basFrmTran
                 "FROM PanRef WHERE PanRef.ScKsID = " & iKsId.ToString & " AND PanRef.GrmCmp = 'KS'"
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         sSQL = "INSERT INTO KsCom (KsID, ComPos, Seq, SectNum, PanRef, SizeNum, Descr)" & _
                " SELECT " & iNewKsId.ToString & ", KsCom.ComPos, KsCom.Seq, KsCom.SectNum, KsCom.PanRef, KsCom.SizeNum, KsCom.Descr" & _
                " FROM KsCom WHERE KsCom.KsId = " & iKsId.ToString & ""
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         ' The columns are unqualified; with only KsShape in FROM, they all resolve to that table.
         sSQL = "INSERT INTO KsShape (KsID, PanRef, Seq, SectNum, Scl, SclSub, SclSubN, SclMix, Len1, Len2, Len3, Len4, Len5, Len6, Len7, Len8, Len9, " & _
@@ -377,6 +391,7 @@ Partial Module basFrmTran
                " FROM KsShape WHERE KsShape.KsId = " & iKsId.ToString & ""
         cmd = New OleDbCommand(sSQL, cn)
         rs = cmd.ExecuteReader
+        rs.Close()
 
         'insert into CmpHist
         sSQL = "INSERT INTO CmpHist (GrmCmp, GrmCmpID, UpdTime, UsrID, PrevRef, Descr) " & _
