@@ -37,7 +37,7 @@ Partial Module basFrmTran
         ' select correct creation date
         If bResetCreDate Then
             '   if new creation time =  true then set current time
-            sCreTime = "'" & Format(Now, "yyyy/MM/dd hh:mm:ss") & "'"
+            sCreTime = "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "'"
         Else
             '   if new crea time = false then just copy the time from rs-record
             sCreTime = "Rs.CreTime"
@@ -69,7 +69,7 @@ Partial Module basFrmTran
                 "Rs.NumTrim, " & _
                 "Rs.Descr, " & _
                 iUsrId.ToString & "," & _
-                "'" & Format(Now, "yyyy/MM/dd hh:mm:ss") & "', " & _
+                "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "', " & _
                 sCreTime & ", " & _
                 "Rs.RibToPlain, " & _
                 "Rs.OffMachSteam, " & _
@@ -131,14 +131,14 @@ Partial Module basFrmTran
         '   insert into compohist
         sSql = "INSERT INTO CmpHist (GrmCmp, GrmCmpID, UpdTime, UsrID, PrevRef, Descr)" & _
                 " VALUES ('RS'," & iNewId.ToString & "," & _
-                "'" & Format(Now, "yyyy/MM/dd hh:mm:ss") & "'," & _
+                "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "'," & _
                 iUsrId.ToString & ",'" & Replace(sOldRef.ToString.Trim, "'", "''") & "','Copied from " & Replace(sOldRef.ToString.Trim, "'", "''") & "')"
         cm = New OleDb.OleDbCommand(sSql, cn)
         tr = cm.ExecuteReader
         tr.Close()
 
         '   get all used rt-stru-id's
-        sSql = "SELECT RsStruSz.RtStruID FROM RsStruSz INNER JOIN RsStru ON (RsStruSz.Pos = RsStru.Pos) AND (RsStruSz.RsID = RsStru.RsID) WHERE (((RsStruSz.RsID)=" & iRsId.ToString & ") AND ((RsStru.DorT)='T'))"
+        sSql = "SELECT DISTINCT RsStruSz.RtStruID FROM RsStruSz INNER JOIN RsStru ON (RsStruSz.Pos = RsStru.Pos) AND (RsStruSz.RsID = RsStru.RsID) WHERE (((RsStruSz.RsID)=" & iRsId.ToString & ") AND ((RsStru.DorT)='T'))"
 
         ' The ids are read from the source style, limited to size rows whose RsStru position has
         ' DorT = 'T'. They are gathered as a ';' list and split again below.
@@ -158,7 +158,7 @@ Partial Module basFrmTran
             ' RtStruTxt select below cannot resolve.
             If bResetCreDate Then
                 '   if new creation time =  true then set current time
-                sCreTime = "'" & Format(Now, "yyyy/MM/dd hh:mm:ss") & "'"
+                sCreTime = "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "'"
             Else
                 '   if new crea time = false then just copy the time from rs-record
                 sCreTime = "RtStruTxt.CreTime"
@@ -207,7 +207,7 @@ Partial Module basFrmTran
                             iNewId.ToString & ", " & _
                             "RtStruTxt.UsrID, " & _
                             sCreTime & ", " & _
-                            "'" & Format(Now, "yyyy/MM/dd hh:mm:ss") & "', " & _
+                            "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "', " & _
                             "RtStruTxt.MachNum, " & _
                             "RtStruTxt.Descr, " & _
                             "RtStruTxt.GaID, " & _
@@ -292,7 +292,7 @@ Partial Module basFrmTran
                 "Str.Descr, " & _
                 iUsrId.ToString & ", " & _
                 "Str.CreTime, " & _
-                "'" & Format(Now, "yyyy/MM/dd hh:mm:ss") & "', " & _
+                "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "', " & _
                 "Str.Unit, " & _
                 "Str.ClrWayID, " & _
                 "Str.AnchPos, " & _
@@ -318,7 +318,7 @@ Partial Module basFrmTran
         '   insert into compohist
         sSql = "INSERT INTO CmpHist (GrmCmp, GrmCmpID, UpdTime, UsrID, PrevRef, Descr)" & _
                 " VALUES ('KR'," & iNewId.ToString & "," & _
-                "'" & Format(Now, "yyyy/MM/dd hh:mm:ss") & "'," & _
+                "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "'," & _
                 iUsrId.ToString & ",'" & Replace(sOldRef.ToString.Trim, "'", "''") & "','Copied from " & Replace(sOldRef.ToString.Trim, "'", "''") & "')"
         cm = New OleDb.OleDbCommand(sSql, cn)
         tr = cm.ExecuteReader
@@ -439,6 +439,7 @@ Partial Module basFrmTran
         End If
 
         If bOnce Then
+            oTr.Close()
             ' search via dflt
             sSql = "SELECT GcGrp.GcId" & _
                     " FROM GcGrp" & _
@@ -535,7 +536,7 @@ Partial Module basFrmTran
         ' Copying stops at the first character that is not a digit or ".". "12.5cm" gives "12.5",
         ' while "cm12" and " 12" give "".
         For iPos = 0 To sTxt.Length - 1
-            If Not ";0;1;2;3;4;5;6;7;8;9;.;".Contains(sTxt.Substring(iPos, 1)) Then
+            If Not "0123456789.".Contains(sTxt.Substring(iPos, 1)) Then
                 Exit For
             Else
                 sRemoveLettersLeaveNumber &= sTxt.Substring(iPos, 1)
