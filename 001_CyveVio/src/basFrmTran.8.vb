@@ -108,7 +108,9 @@ Partial Module basFrmTran
             ' The value is rounded after subtracting 0.01, with ties going to the even number. For
             ' example, "3.7" becomes 3.69 and then 4, and "2.5" becomes 2.49 and then 2.
             If iStrToInt = -1 Then
-                iStrToInt = Math.Round(CDbl(sStr) - 0.01, 0, MidpointRounding.ToEven)
+                Dim dVal As Double
+                iStrToInt = 0
+                If Double.TryParse(sStr, dVal) Then iStrToInt = Math.Round(dVal - 0.01, 0, MidpointRounding.ToEven)
             End If
             Exit Function
         End If
