@@ -248,6 +248,8 @@ Partial Module basFrmTran
             iID = r(0)
         End While
 
+        r.Close()
+
         ' -1 means no 'SYS_GCGRP' list was found, and "" is returned. With several matching items
         ' the last Ref read is returned.
         If iID <> -1 Then
