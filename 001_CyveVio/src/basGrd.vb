@@ -118,7 +118,7 @@ Module basGrd
                 Exit For
             End If
         Next
-        If grd(i, 1).ToString <> "" Then
+        If i >= 0 AndAlso grd(i, 1).ToString <> "" Then
             get_RowCount = i
         Else
             get_RowCount = -1
@@ -288,11 +288,15 @@ Module basGrd
                 Dim iRealRow As Integer
                 iRealRow = sBook(iRow)
                 'BUBBLE UP ALL TEXT UNDER THIS ROW
-                For r = iRealRow To grd.RowCount - 1
+                For r = iRealRow To grd.RowCount - 2
                     'BUBBLE UP ROW BY ROW
                     For c = 0 To grd.Columns.Count - 1
                         grd(r, c) = grd(r + 1, c)
                     Next
+                Next
+                'THE LAST ROW HAS MOVED UP ONE, SO IT IS EMPTIED
+                For c = 0 To grd.Columns.Count - 1
+                    grd(grd.RowCount - 1, c) = ""
                 Next
             Next
 
@@ -356,11 +360,15 @@ Module basGrd
                 Dim iRealRow As Integer
                 iRealRow = sBook(iRow)
                 'BUBBLE UP ALL TEXT UNDER THIS ROW
-                For r = iRealRow To grd.RowCount - 1
+                For r = iRealRow To grd.RowCount - 2
                     'BUBBLE UP ROW BY ROW
                     For c = 0 To grd.Columns.Count - 1
                         grd(r, c) = grd(r + 1, c)
                     Next
+                Next
+                'THE LAST ROW HAS MOVED UP ONE, SO IT IS EMPTIED
+                For c = 0 To grd.Columns.Count - 1
+                    grd(grd.RowCount - 1, c) = ""
                 Next
             Next
 
@@ -391,7 +399,7 @@ Module basGrd
             iStartRow = grd.Row + 1
         End If
         'BUBBLE DOWN ALL TEXT UNDER THIS ROW
-        For r = grd.RowCount - 1 To iStartRow + iNumInsert - 1 Step -1
+        For r = grd.RowCount - 1 To iStartRow + iNumInsert Step -1
             'BUBBLE DOWN ROW BY ROW
             For c = 0 To grd.Columns.Count - 1
                 grd(r, c) = grd(r - iNumInsert, c)
