@@ -52,9 +52,9 @@ Partial Friend Module basStrucCode
                 If sRowInRtp <> "" Then ' Repeat case
                     aryPos = Split(sRowInRtp, ";")
                     iPos = CInt(aryPos(0))
-                    ' Row k lies in a repeat group, so the section count on that group's start row
-                    ' grows by one.
-                    strucRdStruSect(iPos).iRpt = strucRdStruSect(iPos).iRpt + 1
+                    ' Row k lies in a repeat group after its start row, so the section count on that
+                    ' group's start row grows by one.
+                    If iPos <> k Then strucRdStruSect(iPos).iRpt = strucRdStruSect(iPos).iRpt + 1
                 End If
 
                 ReDim Preserve strucRdStruSect(UBound(strucRdStruSect) + 1)
@@ -67,8 +67,9 @@ Partial Friend Module basStrucCode
                 struc_RdStruSect_SetDefaultForRow(k, strucRdStruSect)
                 ' The match reads each row's old iPos before that iPos is replaced by the new
                 ' index, so both steps must stay in this one pass.
+                j = iMastSectn
                 For i = 0 To UBound(strucRdStruSect)
-                    If iMastSectn = strucRdStruSect(i).iPos Then iMastSectn = i
+                    If j <> -1 And j = strucRdStruSect(i).iPos Then iMastSectn = i
                     strucRdStruSect(i).iPos = i
                 Next i
 
@@ -79,7 +80,7 @@ Partial Friend Module basStrucCode
                 If sRowInRtp <> "" Then ' Repeat case
                     aryPos = Split(sRowInRtp, ";")
                     iPos = CInt(aryPos(0))
-                    strucRdStruSect(iPos).iRpt = strucRdStruSect(iPos).iRpt + 1
+                    If CInt(aryPos(1)) <> k Then strucRdStruSect(iPos).iRpt = strucRdStruSect(iPos).iRpt + 1
                 End If
 
                 ReDim Preserve strucRdStruSect(UBound(strucRdStruSect) + 1)
@@ -89,8 +90,9 @@ Partial Friend Module basStrucCode
                 ' The new row goes after the current row k. The row that was at k + 1 has moved
                 ' down.
                 struc_RdStruSect_SetDefaultForRow(k + 1, strucRdStruSect)
+                j = iMastSectn
                 For i = 0 To UBound(strucRdStruSect)
-                    If iMastSectn = strucRdStruSect(i).iPos Then iMastSectn = i
+                    If j <> -1 And j = strucRdStruSect(i).iPos Then iMastSectn = i
                     strucRdStruSect(i).iPos = i
                 Next i
 
@@ -322,7 +324,7 @@ Partial Friend Module basStrucCode
                 iPos = UBound(strucRdStruSect) + 1
                 ReDim Preserve strucRdStruSect(ds.Tables(0).Rows.Count + UBound(strucRdStruSect))
             Else
-                ReDim Preserve strucRdStruSect(ds.Tables(0).Rows.Count - 1)
+                ReDim strucRdStruSect(ds.Tables(0).Rows.Count - 1)
                 iPos = 0 ' First Row for Detail array
             End If
 
