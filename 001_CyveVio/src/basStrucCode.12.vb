@@ -488,7 +488,7 @@ struc_TmCalcOpt_iItemPos_Complete:
         Dim iTemp_MaxFiles As Integer
         Dim udtTemp_LoadStru As struc_FloKnitDir_Single
 
-        ReDim Preserve strucFloKnitDir(0)
+        ReDim strucFloKnitDir(0)
 
         iTemp_File = FreeFile()
         udtTemp_LoadStru.sNameLen = ""
