@@ -133,6 +133,7 @@ Partial Module basStrucCode
         Dim iNum As Integer
         Dim sRegIndex As String
         Dim iEndMarker As Integer
+        Dim iExtraLines As Integer
 
         hFile = FreeFile()
         sRegIndex = iId.ToString
@@ -168,6 +169,7 @@ Partial Module basStrucCode
                 strucFloKnitProg(iLastProgUsed).bA1 = True
             End If
 
+            iExtraLines = 0
             iFunc = -1
             Do
 
@@ -219,6 +221,7 @@ Partial Module basStrucCode
                                 If iOutputFuncIndex > 14 Then
                                     iOutputFuncIndex = 0
                                     iFunc = iFunc + 1
+                                    iExtraLines = iExtraLines + 1
                                     strucFloKnitProg(iLastProgUsed).sLine(iFunc).iCou = -3
 
                                 End If
@@ -229,7 +232,10 @@ Partial Module basStrucCode
                         Next
 
                         ' 2/2/06 - If at end and going on to next func, step back
-                        If iOutputFuncIndex = 0 And strucFloKnitProg(iLastProgUsed).sLine(iFunc).iCou = -3 Then iFunc = iFunc - 1
+                        If iOutputFuncIndex = 0 And strucFloKnitProg(iLastProgUsed).sLine(iFunc).iCou = -3 Then
+                            iFunc = iFunc - 1
+                            iExtraLines = iExtraLines - 1
+                        End If
 
                     Case "L"
 
@@ -254,12 +260,13 @@ Partial Module basStrucCode
                 End Select
 
                 ' 09/01/06 - Check that this line goes with this con line!
-            Loop Until strucFloKnitProg(iLastProgUsed).iLinesUsed = iFunc + 1 Or iFunc = 299
+            Loop Until strucFloKnitProg(iLastProgUsed).iLinesUsed = iFunc + 1 - iExtraLines Or iFunc >= 299
 
             ' Every register takes 4506 bytes however many lines it uses, so this jumps to the
             ' first byte of the next register. Example: after three lines iFunc is 2 and iIndex is
             ' base + 36; adding (300 - 2) * 15 = 4470 gives base + 4506.
-            iIndex = iIndex + ((300 - iFunc) * 15) 'Point to end of kit prog
+            ' Lines opened with iCou -3 have no bytes of their own, so they are not counted here.
+            iIndex = iIndex + ((300 - iFunc + iExtraLines) * 15) 'Point to end of kit prog
             iLastProgUsed = iLastProgUsed + 1
 
         Loop Until iEndMarker = 1 Or iLastProgUsed = iNearIndex
