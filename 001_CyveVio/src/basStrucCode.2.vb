@@ -102,6 +102,7 @@ Partial Module basStrucCode
 						strucFbYn(I).sYnRef = ""
 						strucFbYn(I).sYnDescr = ""
 					End If
+					dr.Close()
 				End With	' ds.Tables(0).Rows
 			Next I
 		Else
@@ -224,7 +225,7 @@ Partial Module basStrucCode
 		Dim iAreaGcID() As Integer
 		'--
 		ReDim iAreaGcID(UBound(strucKsPrtUnitArea, 1) + 1)
-		ReDim Preserve strucKsPrtPanRoute((UBound(strucSysPanRoute, 1) + 1) * (UBound(strucKsPrtUnitArea, 1) + 1) + UBound(strucSysPanRoute, 1))
+		ReDim Preserve strucKsPrtPanRoute((UBound(strucSysPanRoute, 1) + 1) * (UBound(strucKsPrtUnitArea, 1) + 1) + UBound(strucKsPrtUnitArea, 1))
 		K = -1
 		For I = -1 To UBound(strucSysPanRoute, 1)
 			For J = 0 To UBound(strucKsPrtUnitArea, 1)
@@ -362,6 +363,7 @@ Partial Module basStrucCode
 				Loop
 			Else
 			End If
+			dr.Close()
 		Else
 			iGcID = CInt(sRetParam(1).ToString.Trim)
 		End If
@@ -386,6 +388,7 @@ Partial Module basStrucCode
 		com.Parameters.AddWithValue("@MK6Info", strucGcItem(0).sMK6Info)
 		'  execute the SQL command
 		dr = com.ExecuteReader
+		dr.Close()
 		' locate the GcItem_ID
 		Cmd = "SELECT GcItem.GcItemID" _
 			& " FROM GcItem" _
@@ -470,7 +473,7 @@ Partial Module basStrucCode
 		, ByRef sFullData As String _
 		, ByRef strucGcItem() As struc_GcItem)
 		' Gives the same output as struc_GcItem_LoadForGcGrp but searches the passed array instead
-		' of loading one. Here a leading empty ref is tested on sDisplay.
+		' of loading one. A leading empty ref is tested on sFullData, as there.
 		Dim iLoop1, iIndex As Integer
 		Dim sRefs() As String
 		sDisplay = ""
@@ -481,7 +484,7 @@ Partial Module basStrucCode
 			sRefs = Split(sRefList, ";")
 			For iLoop1 = 0 To UBound(sRefs, 1)
 				If sRefs(iLoop1) = "" Then
-					If sDisplay = "" Then
+					If sFullData = "" Then
 						sFullData = sFullData & ";"
 					Else
 						sDisplay = sDisplay & ";"
