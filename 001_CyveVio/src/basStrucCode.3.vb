@@ -512,14 +512,15 @@ Partial Module basStrucCode
                             iCntRecs = 0
                             ' In list mode the slot is the id's position in the caller's list
                             ' rather than the row order. For "12#7#30", the row with GcID 7 goes
-                            ' to strucGc(1). The array is sized by row count, so blank, repeated
-                            ' or unknown ids in the list can give a position past its end. An id
+                            ' to strucGc(1). The array is sized by row count and grown when blank,
+                            ' repeated or unknown ids in the list give a position past its end. An id
                             ' not found in the list falls back to slot 0.
                             For iItemPos = 0 To UBound(sListGcParts)
                                 If sListGcParts(iItemPos) = .Item("GcID").ToString Then
                                     iCntRecs = iItemPos
                                 End If
                             Next
+                            If iCntRecs > UBound(strucGc) Then ReDim Preserve strucGc(iCntRecs)
                         End If
 
                         strucGc(iCntRecs).GcID = .Item("GcID")
