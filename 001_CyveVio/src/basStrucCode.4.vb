@@ -342,6 +342,7 @@ Partial Module basStrucCode
                     ' prtHdr with values equal to those of the new
                     'and blank PrtHdr()
                     struc_prtHdr_BlankItem(0, pub_PrtHdr)
+                    Exit Do
                 Else
                     For j = lD + 1 To UBound(pub_PrtHdr)
                         pub_PrtHdr(j - 1) = pub_PrtHdr(j)
@@ -570,6 +571,7 @@ Partial Module basStrucCode
                 sInfo = sInfo & reader.Item(0).ToString.Trim
             End While
         End If
+        reader.Close()
         'NB: Structure uses Htg GC item name for size spec.altid value.
         ' Replacing that with ID so that conversion is not required if user changes the name later.
         sSclAlts = Split(sInfo, ";")
@@ -585,13 +587,17 @@ Partial Module basStrucCode
             sSelect += " AND ("
             For iRow = 0 To UBound(aTempCls)
                 If aTempCls(iRow) <> "" Then
-                    If iRow > 0 Then
+                    If Not sSelect.EndsWith("(") Then
                         sSelect += " OR "
                     End If
                     sSelect = sSelect & "ScSclDtl.Scl = ?"
                 End If
             Next iRow
-            sSelect += ")"
+            If sSelect.EndsWith(" AND (") Then
+                sSelect = sSelect.Substring(0, sSelect.Length - 6)
+            Else
+                sSelect += ")"
+            End If
         End If
         sSelect += " ORDER BY ScSclDtl.SclPos"
 
