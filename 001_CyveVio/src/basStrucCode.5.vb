@@ -138,7 +138,7 @@ Partial Module basStrucCode
                 ' then the sign is put back, so -0.5 becomes "-.5" and not "-0.5".
                 sTol = sTol & "-" & (-dt.Tables(0).Rows(iCnt)("MinVal")).ToString.TrimStart("0"c)
             Else
-                sTol = sTol & dt.Tables(0).Rows(iCnt)("MaxVal").ToString.TrimStart("0"c)
+                sTol = sTol & dt.Tables(0).Rows(iCnt)("MinVal").ToString.TrimStart("0"c)
             End If
 
             sTol = sTol & ";"
@@ -213,7 +213,7 @@ Partial Module basStrucCode
                 If iPos = -1 Then
                     struc_GcGrpItem_Load("CW;" & iGcItemID("EXT_COLWAY", 0, sParamData(iCnt), cn).ToString, 0, 0, GcGrpItem, cn)
 
-                    If UBound(strucClrWay) = 0 Then
+                    If UBound(strucClrWay) = 0 AndAlso strucClrWay(0).sRef = "" Then
                         iPos = 0
                     Else
                         ReDim Preserve strucClrWay(UBound(strucClrWay) + 1)
