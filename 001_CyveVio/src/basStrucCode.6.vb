@@ -606,7 +606,7 @@ Partial Module basStrucCode
 
         Dim iPos As Integer
 
-        System.Array.Resize(Of struc_KsDrwSectPos)(strucKsDrwSectPos, UBound(strucKsDrwSectPos) + 1)
+        System.Array.Resize(Of struc_KsDrwSectPos)(strucKsDrwSectPos, UBound(strucKsDrwSectPos) + 2)
         iPos = UBound(strucKsDrwSectPos)
         strucKsDrwSectPos(iPos).iSz = iSz
         strucKsDrwSectPos(iPos).iSeq = iSeq
@@ -634,41 +634,46 @@ Partial Module basStrucCode
         iItemID = 0
         sGcID = ""
 
-        'IF GC ref passed, lookup the GCID from that, if not use the gcid passed in
-        If Not sGcRef = "" Then
+        Try
+            'IF GC ref passed, lookup the GCID from that, if not use the gcid passed in
+            If Not sGcRef = "" Then
 
-            sSql = "SELECT Gc.GcID from Gc" _
-                          & " WHERE Gc.Ref = ?"
-            cmd = New OleDbCommand(sSql, cn)
-            cmd.Parameters.AddWithValue("?", sGcRef)
-            dr = cmd.ExecuteReader()
-            bReader = True
-            ' If several groups share the ref, the last row read wins.
-            Do While dr.Read
-                sGcID = dr.Item(0).ToString.Trim
-            Loop
-        Else
-            sGcID = iGcID.ToString.Trim
-        End If
+                sSql = "SELECT Gc.GcID from Gc" _
+                              & " WHERE Gc.Ref = ?"
+                cmd = New OleDbCommand(sSql, cn)
+                cmd.Parameters.AddWithValue("?", sGcRef)
+                dr = cmd.ExecuteReader()
+                bReader = True
+                ' If several groups share the ref, the last row read wins.
+                Do While dr.Read
+                    sGcID = dr.Item(0).ToString.Trim
+                Loop
+                dr.Close()
+                bReader = False
+            Else
+                sGcID = iGcID.ToString.Trim
+            End If
 
-        ' An id of "0" is treated the same as no group.
-        If Not sGcID = "" And Not sGcID = "0" Then
-            sSql = "SELECT GcItem.GcItemId" _
-                & " FROM GcItem " _
-                & " WHERE GcItem.Ref = ?" _
-                & " AND GcItem.GcId = " & sGcID
-            cmd = New OleDbCommand(sSql, cn)
-            cmd.Parameters.AddWithValue("?", sGcItemRef)
-            dr = cmd.ExecuteReader()
-            bReader = True
+            ' An id of "0" is treated the same as no group.
+            If Not sGcID = "" And Not sGcID = "0" Then
+                sSql = "SELECT GcItem.GcItemId" _
+                    & " FROM GcItem " _
+                    & " WHERE GcItem.Ref = ?" _
+                    & " AND GcItem.GcId = " & sGcID
+                cmd = New OleDbCommand(sSql, cn)
+                cmd.Parameters.AddWithValue("?", sGcItemRef)
+                dr = cmd.ExecuteReader()
+                bReader = True
 
-            Do While dr.Read
-                iItemID = CInt(dr.Item(0).ToString.Trim)
-            Loop
-        End If
-        If bReader = True Then
-            dr.Close()
-        End If
+                Do While dr.Read
+                    iItemID = CInt(dr.Item(0).ToString.Trim)
+                Loop
+            End If
+        Finally
+            If bReader = True Then
+                dr.Close()
+            End If
+        End Try
 
         Return iItemID
     End Function
