@@ -240,7 +240,7 @@ Partial Module basStrucCode
         Dim iPos As Integer
 
 
-        If strucRsCom(0).sDescr <> "" Then
+        If strucRsCom(0).sDescr = "" Then
             iPos = 0
         Else
             ReDim Preserve strucRsCom(UBound(strucRsCom) + 1)
