@@ -536,7 +536,7 @@ Partial Module basStrucCode
 
         ' With only the new row present, there is nothing to move it past.
         If UBound(strucRsStru) > 0 Then
-            For iCntr = UBound(strucRsStru) To iInsertPos Step -1
+            For iCntr = UBound(strucRsStru) To iInsertPos + 1 Step -1
                 struc_RsStru_MoveUpDown(iCntr, True, strucRsStru, strucRsStruDtl, strucRsCom)
             Next
         End If
