@@ -43,11 +43,11 @@ Partial Module basStrucCode
                End If
             End If
          Next i
-         If UBound(strucRsCom) = 0 Then bGood = True
+         If UBound(strucRsStruDtl) = 0 And strucRsStruDtl(0).iPos <> iPos Then bGood = True
       Loop Until bGood = True
 
       Do
-         bGood = False
+         bGood = True
          For i = 0 To UBound(strucRsCom)
             If strucRsCom(i).iPos = iPos Then
                If i = 0 And UBound(strucRsCom) = 0 Then
@@ -308,6 +308,7 @@ Partial Module basStrucCode
             cmd.Parameters.AddWithValue("@Ref", If(strucRtStruTxt(i).sRef, ""))
             cmd.Parameters.AddWithValue("@Dvn", If(strucRtStruTxt(i).sDvn, ""))
             rs = cmd.ExecuteReader()
+            rs.Close()
             sSql = "SELECT RtStruTxt.RtStruID FROM RtStruTxt " & _
                    "WHERE RtStruTxt.Ref = ? AND " & _
                          "RtStruTxt.GorL = 'G' AND RtStruTxt.RsId = 0 AND " & _
@@ -319,6 +320,7 @@ Partial Module basStrucCode
             Do While rs.Read
                iRtStruID = rs(0)
             Loop
+            rs.Close()
          Else
             sSql = "INSERT INTO RtStruTxt (Ref, Dvn, GorL, RsId) " & _
                     " VALUES (?,?,'L'," & _
@@ -327,6 +329,7 @@ Partial Module basStrucCode
             cmd.Parameters.AddWithValue("@Ref", If(strucRtStruTxt(i).sRef, ""))
             cmd.Parameters.AddWithValue("@Dvn", If(strucRtStruTxt(i).sDvn, ""))
             rs = cmd.ExecuteReader()
+            rs.Close()
             sSql = "SELECT RtStruTxt.RtStruID FROM RtStruTxt " & _
                    "WHERE RtStruTxt.Ref = ? AND " & _
                          "RtStruTxt.GorL = 'L' AND RtStruTxt.RsId = " & strucRtStruTxt(i).iRsId.ToString & " AND " & _
@@ -338,6 +341,7 @@ Partial Module basStrucCode
             Do While rs.Read
                iRtStruID = rs(0)
             Loop
+            rs.Close()
          End If
          ' The new id is stored back so the element now points at the inserted row.
          strucRtStruTxt(i).iRtStruID = iRtStruID
@@ -395,6 +399,7 @@ Partial Module basStrucCode
          sHistDescr = "Renamed from " & sOldRef.ToString.Trim
       End If
       If sSql <> "" Then
+         rs.Close()
          cmd = New OleDbCommand(sSql, cn)
          cmd.Parameters.AddWithValue("@PrevRef", sOldRef.ToString.Trim)
          cmd.Parameters.AddWithValue("@Descr", sHistDescr)
