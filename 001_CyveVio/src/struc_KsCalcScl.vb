@@ -236,7 +236,7 @@ Public Structure struc_KsCalcScl
   Dim bNS_NKRG_RaglanSleeveTopToMark As Boolean
   Dim bHR_RGHR_Rag As Boolean
   Dim bBY_TBRG_RaglanTopToBackPressOff As Boolean
-  Dim bSE_AAAA_ParteADireitoAposDiminuicoes As Single
+  Dim bSE_AAAA_ParteADireitoAposDiminuicoes As Boolean
   Dim bEF_EPFV_FrontEpauletteFromTop As Boolean
   Dim bEB_EPBV_BackEpauletteFromTop As Boolean
   Dim bSD_SDV_SaddleDepth As Boolean
