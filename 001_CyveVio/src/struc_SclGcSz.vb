@@ -124,7 +124,7 @@ Public Structure struc_SclGcSz
       StrucReturn.rstRecordSet = RecordSet
     Else
       'Clear record
-      StrucReturn.rstRecordSet.Clear()
+      StrucReturn.rstRecordSet = Nothing
       StrucReturn.iGcId = Nothing
       StrucReturn.sDflt = Nothing
       StrucReturn.sMaxValSet = Nothing
