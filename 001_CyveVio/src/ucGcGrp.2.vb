@@ -36,7 +36,8 @@ Partial Public Class ucGcGrp
         load_pub_Gc() 'load year items
         'resize pub_Gc if multiPan and needs splitting
         Dim sCopyPan() As String = Split(pub_sGrdGcGrpOpt(2), "#")
-        For lLopGc = 0 To UBound(pub_Gc)
+        lLopGc = 0
+        Do While lLopGc <= UBound(pub_Gc)
             ' The entry is split into one entry per "#" part of option 2. Parts are placed from
             ' the last one down, each at lLopGc + 1, so they keep their order. For example,
             ' "A#B#C" gives A, B, C.
@@ -52,8 +53,10 @@ Partial Public Class ucGcGrp
                         pub_Gc(lLopGc + 1).PanDescr = sCopyPan(iPos)
                     End If
                 Next
+                lLopGc += UBound(sCopyPan)
             End If
-        Next
+            lLopGc += 1
+        Loop
         load_Col() 'load col name and fill width
         load_Initial_Rows() 'load the 4 columns and the appropriate number of rows
         pub_bReadOnlyFull = False
