@@ -480,7 +480,6 @@ Partial Public Class ucGcGrp
             grdSel.Delete(0)
         Loop
 
-        If pub_Gc(iGc_Pos).MK6Info.ToString.Trim.StartsWith("*TBL_") Then Exit Sub 'Flag used to make sure nothing gets populated here -- theorectically this should not happen
         sSQL = ""
 
         ' An nFunc of 3, or any value outside 0 to 2, leaves grdSel empty.
@@ -493,6 +492,7 @@ Partial Public Class ucGcGrp
                     Case 2 : iGc_Pos = CInt(grdGcGrpPan.Columns(0).Value)
                     Case 1 : iGc_Pos = CInt(grdGcGrpSz.Columns(0).Value)
                 End Select
+                If pub_Gc(iGc_Pos).MK6Info.ToString.Trim.StartsWith("*TBL_") Then Exit Sub 'Flag used to make sure nothing gets populated here -- theorectically this should not happen
 
                 If pub_Gc(iGc_Pos).MK6Info.ToString.Trim.StartsWith("TBL_") Then
                     ' A TBL_ value not listed here leaves sSQL empty, so grdSel stays empty.
@@ -553,6 +553,7 @@ Partial Public Class ucGcGrp
                     Else
                         sSQL = ""
                     End If
+                    Dr.Close()
                 End If
         End Select
 
