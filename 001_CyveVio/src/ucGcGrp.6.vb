@@ -244,8 +244,8 @@ Partial Public Class ucGcGrp
     Public Delegate Sub ucGcGrp_CloseEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub ucGcGrpTabChangeEventHandler(ByVal iIndex As Integer)
     Private Sub grdGcGrp_FetchRowStyle(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles grdGcGrp.FetchRowStyle
-        Dim fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
-        Dim fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
+        Static fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
+        Static fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
         ' A non-empty column 3 marks an inherited row and shows it in italics. Other rows get the
         ' plain font.
         If Me.grdGcGrp.Item(e.Row, 3) = "" Then
@@ -255,8 +255,8 @@ Partial Public Class ucGcGrp
         End If
     End Sub
     Private Sub grdGcGrpPan_FetchRowStyle(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles grdGcGrpPan.FetchRowStyle
-        Dim fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
-        Dim fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
+        Static fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
+        Static fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
         If Me.grdGcGrpPan.Item(e.Row, 3) = "" Then
             e.CellStyle.Font = fntBld
         Else
@@ -264,8 +264,8 @@ Partial Public Class ucGcGrp
         End If
     End Sub
     Private Sub grdGcGrpSz_FetchRowStyle(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles grdGcGrpSz.FetchRowStyle
-        Dim fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
-        Dim fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
+        Static fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
+        Static fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
         If Me.grdGcGrpSz.Item(e.Row, 3) = "" Then
             e.CellStyle.Font = fntBld
         Else
