@@ -43,7 +43,7 @@ Partial Public Class ucGcGrp
     End Sub
     Public Function get_gc_GetRowFor(ByVal sParam As String) As String
         Dim ret As String = ""
-        Dim iNum As Integer
+        Dim iNum As Integer = -1
         Dim sS() As String
 
 
@@ -66,7 +66,7 @@ Partial Public Class ucGcGrp
 
     Public Function get_gc_GetRowNumber(ByVal sParam As String) As Integer
         Dim ret As Integer = -1
-        Dim iNum As Integer
+        Dim iNum As Integer = -1
         Dim sS() As String
 
         sS = Split(sParam, ";")
@@ -224,12 +224,12 @@ Partial Public Class ucGcGrp
                 iTmp = (iGcGrpHt + iGcGrpSzHt + iGcGrpPanHt + (GAP * iTotalTimes)) - tabPgGcDtl.Height
                 Do
                     iTmpLast = iTmp
-                    If bGrdGcGrp = True And grdGcGrp.RowCount > 2 Then
+                    If bGrdGcGrp = True And grdGcGrp.RowCount > 2 And iGcGrpHt - grdGcGrp.RowHeight >= (2 * grdGcGrp.RowHeight) + (2 * grdGcGrp.RowDivider.Style) + grdGcGrp.CaptionHeight Then
                         iGcGrpHt = iGcGrpHt - grdGcGrp.RowHeight
                         iTmp = iTmp - grdGcGrp.RowHeight
                     End If
                     If iTmp <= 0 Then Exit Do
-                    If bGrdGcGrpSz = True And grdGcGrpSz.RowCount > 2 Then
+                    If bGrdGcGrpSz = True And grdGcGrpSz.RowCount > 2 And iGcGrpSzHt - grdGcGrp.RowHeight >= (2 * grdGcGrp.RowHeight) + (2 * grdGcGrp.RowDivider.Style) + grdGcGrp.CaptionHeight Then
                         iGcGrpSzHt = iGcGrpSzHt - grdGcGrp.RowHeight
                         iTmp = iTmp - grdGcGrp.RowHeight
                     End If
