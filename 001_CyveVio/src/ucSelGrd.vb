@@ -169,6 +169,7 @@ Public Class ucSelGrd
 
                         .ValueItems.Values.Add(valueItem)
                     Loop
+                    myreader.Close()
 
                 End With
                 With grdSel.Splits(0).DisplayColumns(iNewCol)
@@ -267,9 +268,8 @@ Public Class ucSelGrd
     Private Sub grdSel_UnboundColumnUpdated(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.UnboundColumnFetchEventArgs) Handles grdSel.UnboundColumnUpdated
         Select Case iSelWhat
             Case 1
-                ' Flips the stored flag instead of reading e.Value, so it stays in step only while
-                ' each update is a single toggle.
-                bSel(e.Row) = Not bSel(e.Row)
+                ' Reads e.Value, so it stays in step however many times the box was toggled.
+                bSel(e.Row) = CBool(e.Value)
             Case 2
                 iSel(e.Row) = e.Value
         End Select
