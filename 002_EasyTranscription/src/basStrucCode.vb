@@ -127,147 +127,150 @@ Module basStrucCode
             ' load as a different number or throw under another, and text that is not a number
             ' throws.
             objStreamReader = New IO.StreamReader(sFile)
+            Try
+                'File Version
+                strucSettingsGlobal.sVersion = objStreamReader.ReadLine()
 
-            'File Version
-            strucSettingsGlobal.sVersion = objStreamReader.ReadLine()
+                ' Only a first line of "1" is understood. For any other value, sVersion takes that
+                ' line and every other field keeps what the caller passed in. The lines below must
+                ' stay in the exact order struc_Settings_Save writes them: version, type, dictionary,
+                ' then per pedal Shift, Ctrl, Key, Toggle and the four skip numbers. That gives 3 + 3
+                ' × 8 = 27 lines in all.
+                If (strucSettingsGlobal.sVersion = "1") Then
+                    'Pedal type
+                    strucSettingsGlobal.sPeddleType = objStreamReader.ReadLine()
 
-            ' Only a first line of "1" is understood. For any other value, sVersion takes that
-            ' line and every other field keeps what the caller passed in. The lines below must
-            ' stay in the exact order struc_Settings_Save writes them: version, type, dictionary,
-            ' then per pedal Shift, Ctrl, Key, Toggle and the four skip numbers. That gives 3 + 3
-            ' × 8 = 27 lines in all.
-            If (strucSettingsGlobal.sVersion = "1") Then
-                'Pedal type
-                strucSettingsGlobal.sPeddleType = objStreamReader.ReadLine()
+                    'Dictionary language
+                    strucSettingsGlobal.sDictionary = objStreamReader.ReadLine()
 
-                'Dictionary language
-                strucSettingsGlobal.sDictionary = objStreamReader.ReadLine()
+                    'Peddle 1
+                    'Shift
+                    sTemp = objStreamReader.ReadLine()
+                    ' Only an exact "Y" gives True. "N", any other text and a missing line all give
+                    ' False.
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(0).bShift = True
+                    Else
+                        strucSettingsPeddle(0).bShift = False
+                    End If
 
-                'Peddle 1
-                'Shift
-                sTemp = objStreamReader.ReadLine()
-                ' Only an exact "Y" gives True. "N", any other text and a missing line all give
-                ' False.
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(0).bShift = True
-                Else
-                    strucSettingsPeddle(0).bShift = False
+                    'Ctrl
+                    sTemp = objStreamReader.ReadLine()
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(0).bCtrl = True
+                    Else
+                        strucSettingsPeddle(0).bCtrl = False
+                    End If
+
+                    'Key
+                    strucSettingsPeddle(0).sKey = objStreamReader.ReadLine()
+
+                    'Toggle
+                    sTemp = objStreamReader.ReadLine()
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(0).bToggle = True
+                    Else
+                        strucSettingsPeddle(0).bToggle = False
+                    End If
+
+                    'Single skip
+                    strucSettingsPeddle(0).rSingleSkip = objStreamReader.ReadLine()
+
+                    'Multiple skip time
+                    strucSettingsPeddle(0).rTimeToMultipleSkip = objStreamReader.ReadLine()
+
+                    'Time multiple skip lasts
+                    strucSettingsPeddle(0).rMultipleSkipTime = objStreamReader.ReadLine()
+
+                    'Multiple skip interval
+                    strucSettingsPeddle(0).rMultipleSkipInterval = objStreamReader.ReadLine()
+
+                    'Peddle 2
+                    'Shift
+                    sTemp = objStreamReader.ReadLine()
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(1).bShift = True
+                    Else
+                        strucSettingsPeddle(1).bShift = False
+                    End If
+
+                    'Ctrl
+                    sTemp = objStreamReader.ReadLine()
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(1).bCtrl = True
+                    Else
+                        strucSettingsPeddle(1).bCtrl = False
+                    End If
+
+                    'Key
+                    strucSettingsPeddle(1).sKey = objStreamReader.ReadLine()
+
+                    'Toggle
+                    sTemp = objStreamReader.ReadLine()
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(1).bToggle = True
+                    Else
+                        strucSettingsPeddle(1).bToggle = False
+                    End If
+
+                    'Single skip
+                    strucSettingsPeddle(1).rSingleSkip = objStreamReader.ReadLine()
+
+                    'Multiple skip time
+                    strucSettingsPeddle(1).rTimeToMultipleSkip = objStreamReader.ReadLine()
+
+                    'Time multiple skip lasts
+                    strucSettingsPeddle(1).rMultipleSkipTime = objStreamReader.ReadLine()
+
+                    'Multiple skip interval
+                    strucSettingsPeddle(1).rMultipleSkipInterval = objStreamReader.ReadLine()
+
+                    'Peddle 3
+                    'Shift
+                    sTemp = objStreamReader.ReadLine()
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(2).bShift = True
+                    Else
+                        strucSettingsPeddle(2).bShift = False
+                    End If
+
+                    'Ctrl
+                    sTemp = objStreamReader.ReadLine()
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(2).bCtrl = True
+                    Else
+                        strucSettingsPeddle(2).bCtrl = False
+                    End If
+
+                    'Key
+                    strucSettingsPeddle(2).sKey = objStreamReader.ReadLine()
+
+                    'Toggle
+                    sTemp = objStreamReader.ReadLine()
+                    If (sTemp = "Y") Then
+                        strucSettingsPeddle(2).bToggle = True
+                    Else
+                        strucSettingsPeddle(2).bToggle = False
+                    End If
+
+                    'Single skip
+                    strucSettingsPeddle(2).rSingleSkip = objStreamReader.ReadLine()
+
+                    'Multiple skip time
+                    strucSettingsPeddle(2).rTimeToMultipleSkip = objStreamReader.ReadLine()
+
+                    'Time multiple skip lasts
+                    strucSettingsPeddle(2).rMultipleSkipTime = objStreamReader.ReadLine()
+
+                    'Multiple skip interval
+                    strucSettingsPeddle(2).rMultipleSkipInterval = objStreamReader.ReadLine()
+
+                    'Close file
+                    objStreamReader.Close()
                 End If
-
-                'Ctrl
-                sTemp = objStreamReader.ReadLine()
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(0).bCtrl = True
-                Else
-                    strucSettingsPeddle(0).bCtrl = False
-                End If
-
-                'Key
-                strucSettingsPeddle(0).sKey = objStreamReader.ReadLine()
-
-                'Toggle
-                sTemp = objStreamReader.ReadLine()
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(0).bToggle = True
-                Else
-                    strucSettingsPeddle(0).bToggle = False
-                End If
-
-                'Single skip
-                strucSettingsPeddle(0).rSingleSkip = objStreamReader.ReadLine()
-
-                'Multiple skip time
-                strucSettingsPeddle(0).rTimeToMultipleSkip = objStreamReader.ReadLine()
-
-                'Time multiple skip lasts
-                strucSettingsPeddle(0).rMultipleSkipTime = objStreamReader.ReadLine()
-
-                'Multiple skip interval
-                strucSettingsPeddle(0).rMultipleSkipInterval = objStreamReader.ReadLine()
-
-                'Peddle 2
-                'Shift
-                sTemp = objStreamReader.ReadLine()
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(1).bShift = True
-                Else
-                    strucSettingsPeddle(1).bShift = False
-                End If
-
-                'Ctrl
-                sTemp = objStreamReader.ReadLine()
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(1).bCtrl = True
-                Else
-                    strucSettingsPeddle(1).bCtrl = False
-                End If
-
-                'Key
-                strucSettingsPeddle(1).sKey = objStreamReader.ReadLine()
-
-                'Toggle
-                sTemp = objStreamReader.ReadLine()
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(1).bToggle = True
-                Else
-                    strucSettingsPeddle(1).bToggle = False
-                End If
-
-                'Single skip
-                strucSettingsPeddle(1).rSingleSkip = objStreamReader.ReadLine()
-
-                'Multiple skip time
-                strucSettingsPeddle(1).rTimeToMultipleSkip = objStreamReader.ReadLine()
-
-                'Time multiple skip lasts
-                strucSettingsPeddle(1).rMultipleSkipTime = objStreamReader.ReadLine()
-
-                'Multiple skip interval
-                strucSettingsPeddle(1).rMultipleSkipInterval = objStreamReader.ReadLine()
-
-                'Peddle 3
-                'Shift
-                sTemp = objStreamReader.ReadLine()
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(2).bShift = True
-                Else
-                    strucSettingsPeddle(2).bShift = False
-                End If
-
-                'Ctrl
-                sTemp = objStreamReader.ReadLine()
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(2).bCtrl = True
-                Else
-                    strucSettingsPeddle(2).bCtrl = False
-                End If
-
-                'Key
-                strucSettingsPeddle(2).sKey = objStreamReader.ReadLine()
-
-                'Toggle
-                sTemp = objStreamReader.ReadLine()
-                If (sTemp = "Y") Then
-                    strucSettingsPeddle(2).bToggle = True
-                Else
-                    strucSettingsPeddle(2).bToggle = False
-                End If
-
-                'Single skip
-                strucSettingsPeddle(2).rSingleSkip = objStreamReader.ReadLine()
-
-                'Multiple skip time
-                strucSettingsPeddle(2).rTimeToMultipleSkip = objStreamReader.ReadLine()
-
-                'Time multiple skip lasts
-                strucSettingsPeddle(2).rMultipleSkipTime = objStreamReader.ReadLine()
-
-                'Multiple skip interval
-                strucSettingsPeddle(2).rMultipleSkipInterval = objStreamReader.ReadLine()
-
-                'Close file
+            Finally
                 objStreamReader.Close()
-            End If
+            End Try
         End If
     End Sub
 
