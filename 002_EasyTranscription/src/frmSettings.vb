@@ -70,34 +70,37 @@ Public Class frmSettings
         End If
 
         pub_SettingsPeddle(1).sKey = cboBKey.Text
-        ' CSng parses with the current culture and throws on empty or non-numeric text. Because
-        ' that happens before struc_Settings_Save, a bad entry leaves both settings files
-        ' untouched.
-        pub_SettingsPeddle(1).rSingleSkip = CSng(txtBSingleSkipTime.Text)
-        pub_SettingsPeddle(1).rTimeToMultipleSkip = CSng(txtBTimeToMultipleSkip.Text)
-        pub_SettingsPeddle(1).rMultipleSkipTime = CSng(txtBMultipleSkipTime.Text)
-        pub_SettingsPeddle(1).rMultipleSkipInterval = CSng(txtBMultipleSkipInterval.Text)
+        ' CSng parses with the current culture and throws on empty or non-numeric text. The entry
+        ' is then reported and the handler returns before struc_Settings_Save, so a bad entry
+        ' leaves both settings files untouched.
+        Try
+            pub_SettingsPeddle(1).rSingleSkip = CSng(txtBSingleSkipTime.Text)
+            pub_SettingsPeddle(1).rTimeToMultipleSkip = CSng(txtBTimeToMultipleSkip.Text)
+            pub_SettingsPeddle(1).rMultipleSkipTime = CSng(txtBMultipleSkipTime.Text)
+            pub_SettingsPeddle(1).rMultipleSkipInterval = CSng(txtBMultipleSkipInterval.Text)
 
-        'Set forward values to variables
-        If chkFShift.CheckState = CheckState.Checked Then
-            pub_SettingsPeddle(2).bShift = True
-        Else
-            pub_SettingsPeddle(2).bShift = False
-        End If
+            'Set forward values to variables
+            If chkFShift.CheckState = CheckState.Checked Then
+                pub_SettingsPeddle(2).bShift = True
+            Else
+                pub_SettingsPeddle(2).bShift = False
+            End If
 
-        If chkFCtrl.CheckState = CheckState.Checked Then
-            pub_SettingsPeddle(2).bCtrl = True
-        Else
-            pub_SettingsPeddle(2).bCtrl = False
-        End If
+            If chkFCtrl.CheckState = CheckState.Checked Then
+                pub_SettingsPeddle(2).bCtrl = True
+            Else
+                pub_SettingsPeddle(2).bCtrl = False
+            End If
 
-        pub_SettingsPeddle(2).sKey = cboFKey.Text
-        ' Typed entries in these boxes are limited to one character (MaxLength 1), so each typed
-        ' value is a single digit.
-        pub_SettingsPeddle(2).rSingleSkip = CSng(txtFSingleSkipTime.Text)
-        pub_SettingsPeddle(2).rTimeToMultipleSkip = CSng(txtFTimeToMultipleSkip.Text)
-        pub_SettingsPeddle(2).rMultipleSkipTime = CSng(txtFMultipleSkipTime.Text)
-        pub_SettingsPeddle(2).rMultipleSkipInterval = CSng(txtFMultipleSkipInterval.Text)
+            pub_SettingsPeddle(2).sKey = cboFKey.Text
+            pub_SettingsPeddle(2).rSingleSkip = CSng(txtFSingleSkipTime.Text)
+            pub_SettingsPeddle(2).rTimeToMultipleSkip = CSng(txtFTimeToMultipleSkip.Text)
+            pub_SettingsPeddle(2).rMultipleSkipTime = CSng(txtFMultipleSkipTime.Text)
+            pub_SettingsPeddle(2).rMultipleSkipInterval = CSng(txtFMultipleSkipInterval.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox("Each skip time has to be a number in seconds", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Validation error")
+            Exit Sub
+        End Try
 
         'save the settings to settings file
         struc_Settings_Save(pub_SettingsGlobal, pub_SettingsPeddle)
