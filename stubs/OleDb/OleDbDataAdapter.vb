@@ -43,7 +43,10 @@ Namespace Global.System.Data.OleDb
             Return tbl.Rows.Count
         End Function
 
+        ' As DataAdapter.Dispose, which drops the table mappings: an adapter used again starts
+        ' with none.
         Public Sub Dispose() Implements IDisposable.Dispose
+            TableMappings.Clear()
         End Sub
     End Class
 
