@@ -1597,7 +1597,7 @@ Public Class ucGrdPan
     Private Sub grdPan_FetchRowStyle(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles grdPan.FetchRowStyle
         ' Will display italic if the edit question still needs to be asked
         If pub_sEdit_Question <> "" Then
-            Dim ff As New Font(e.CellStyle.Font.Name, e.CellStyle.Font.Size, FontStyle.Italic)
+            Static ff As New Font(e.CellStyle.Font.Name, e.CellStyle.Font.Size, FontStyle.Italic)
             e.CellStyle.Font = ff
         End If
     End Sub
