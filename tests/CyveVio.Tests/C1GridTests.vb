@@ -48,4 +48,15 @@ Public Class C1GridTests
         GetType(DataGridView).GetMethod("OnCellFormatting", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, New Object() {e})
         Return e.CellStyle.Font
     End Function
+
+    ' All twenty sizes filled: two selected sizes are cut, and the last size is left once.
+    <Test>
+    Public Sub SelectedRows_CutFromAFullList_LeaveTheLastSizeOnce()
+        Dim uc As ucSzRef = Shown(New ucSzRef)
+        uc.ucSzRef_Configure(0, "Sizes", String.Join(";", Enumerable.Range(1, 20).Select(Function(i) "S" & i)), cn)
+        uc.grdSz.SelectedRows.Add(0)
+        uc.grdSz.SelectedRows.Add(2)
+        uc.cmdCut.PerformClick()
+        Assert.That(uc.ucSzRef_sGetSizeRefs(), [Is].EqualTo(String.Join(";", Enumerable.Range(1, 20).Where(Function(i) i <> 1 And i <> 3).Select(Function(i) "S" & i))))
+    End Sub
 End Class

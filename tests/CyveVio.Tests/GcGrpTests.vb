@@ -204,4 +204,16 @@ Public Class GcGrpTests
         Assert.That(StartDb.Answered(DialogResult.Yes, Sub() uc.cmdSave.PerformClick()).Count, [Is].EqualTo(1))
         Assert.That({uc.grdGcGrpSz(0, 3), uc.grdGcGrpSz(0, 4), uc.grdGcGrpSz(0, 5)}, [Is].EqualTo({"", "20", "21"}))
     End Sub
+
+    ' Every characteristic per size and panel is split into one size row per panel head, also the
+    ' ones after the first split.
+    <Test>
+    Public Sub SizeAndPanelCharacteristics_AreEachSplitPerPanelHead()
+        StartDb.Exec(frm.cn, "INSERT INTO Gc (GcID, Ref, Descr, TypeInf, MultSel, Req, MultSz, MultPan, MK6Info) VALUES (26, 'WID', 'Width', 1, '0', '0', '1', '1', ''), (27, 'DEP', 'Depth', 1, '0', '0', '1', '1', '')")
+        StartDb.Exec(frm.cn, "INSERT INTO GcGrp (GcID, GrmCmp, Seq, DfltOrSite) VALUES (26, 'SC', 6, 'D'), (27, 'SC', 7, 'D')")
+        frm.Close()
+        frm = StartDb.NewMain()
+        uc = StartDb.OnTab(frm.ucGcGrp1)
+        Assert.That(GrdUser.Cells(uc.grdGcGrpSz, 2), [Is].EqualTo({"Length", "Width (BK)", "Width (FR)", "Width (SL)", "Depth (BK)", "Depth (FR)", "Depth (SL)"}))
+    End Sub
 End Class

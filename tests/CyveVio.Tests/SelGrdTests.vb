@@ -44,4 +44,18 @@ Public Class SelGrdTests
             Assert.That(dgv(uc.iNewCol, 1).FormattedValue, [Is].EqualTo("Use default area"))
         End Using
     End Sub
+
+    ' A tick box set to the value it already has (ticked twice before the update) keeps that value.
+    <Test>
+    Public Sub SecurityGroups_ATickCommittedUnchanged_KeepsTheSelection()
+        For Each s As String In {"B", "A", "C"}
+            oSql("INSERT INTO SecGrp (Ref, Descr) VALUES (?, ?)", s, "Group " & s)
+        Next
+        Using frm As frmMain = frmStarted("SC1")
+            Dim uc As ucSelGrd = frm.ucSelGrd2
+            uc.loadGridsSelection(",2,3,")
+            uc.grdSel(0, uc.iNewCol) = True
+            Assert.That(uc.sGridSelected(), [Is].EqualTo("2,3"))
+        End Using
+    End Sub
 End Class

@@ -100,4 +100,23 @@ Public Class SettingsFormTests
 
         Assert.IsFalse(File.Exists(TestUserFolder.AppFile("EasyTranscription.settings")))
     End Sub
+
+    ' A time box without a check, emptied, is reported on Save, and nothing is saved.
+    <Test>
+    Public Sub EmptiedForwardIntervalIsReportedOnSaveAndNothingIsSaved()
+        TestUserFolder.SavedSettings("KEYBOARD")
+        Dim sBefore As String = File.ReadAllText(TestUserFolder.AppFile("EasyTranscription.settings"))
+        Using steps As New DialogSteps
+            steps.On(Of frmSettings)(Sub(f)
+                                         f.txtFMultipleSkipInterval.Text = ""
+                                         f.cmdSave.PerformClick()
+                                     End Sub)
+            steps.Answer(DialogResult.OK, "Validation error")
+            steps.On(Of frmSettings)(Sub(f) f.Close())
+            AppForms.Forms.frmSettings.ShowDialog()
+            Assert.AreEqual(0, steps.Left)
+        End Using
+
+        Assert.AreEqual(sBefore, File.ReadAllText(TestUserFolder.AppFile("EasyTranscription.settings")))
+    End Sub
 End Class
