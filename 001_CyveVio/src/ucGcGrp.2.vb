@@ -35,7 +35,7 @@ Partial Public Class ucGcGrp
         load_pub_sGrdGcGrpOpt(sParam) 'deal with large/equipment stream-GcGrp option, e.g. read/add only or read/edit all
         load_pub_Gc() 'load year items
         'resize pub_Gc if multiPan and needs splitting
-        Dim sCopyPan() As String = Split(pub_sGrdGcGrpOpt(2), "#")
+        Dim sCopyPan() As String = Split(pub_sGrdGcGrpOpt(co_GrdGcGrpPanHead), "#")
         lLopGc = 0
         Do While lLopGc <= UBound(pub_Gc)
             ' The entry is split into one entry per "#" part of option 2. Parts are placed from
@@ -130,11 +130,11 @@ Partial Public Class ucGcGrp
         ' An entry with both MultPan and MultSz set to "1" matches none of these cases, so no grid
         ' is written.
         If pub_Gc(iRow).MultPan = "0" And pub_Gc(iRow).MultSz = "0" Then
-            Call set_gc_SingleRow(iRow, 0, sInherit, sDisplay, sFullData, grdGcGrp)
+            Call set_gc_SingleRow(iRow, co_GrdGcGrp, sInherit, sDisplay, sFullData, grdGcGrp)
         ElseIf pub_Gc(iRow).MultPan = "0" And pub_Gc(iRow).MultSz = "1" Then
-            Call set_gc_SingleRow(iRow, 1, sInherit, sDisplay, sFullData, grdGcGrpSz)
+            Call set_gc_SingleRow(iRow, co_GrdGcGrpSz, sInherit, sDisplay, sFullData, grdGcGrpSz)
         ElseIf pub_Gc(iRow).MultPan = "1" And pub_Gc(iRow).MultSz = "0" Then
-            Call set_gc_SingleRow(iRow, 2, sInherit, sDisplay, sFullData, grdGcGrpPan)
+            Call set_gc_SingleRow(iRow, co_GrdGcGrpPan, sInherit, sDisplay, sFullData, grdGcGrpPan)
         End If
     End Sub
     Private Sub set_gc_SingleRow(ByVal iRow As Integer, ByVal iGrd As Integer, ByVal sInherit As String, ByVal sDisplay As String, ByVal sFullData As String, ByRef grd As C1.Win.C1TrueDBGrid.C1TrueDBGrid)
@@ -154,14 +154,14 @@ Partial Public Class ucGcGrp
                         'a new iRefDescr line has been passed
                         'clear as much of the existing line, except keep the values unchanged in the existing line
                         Select Case iGrd
-                            Case 0
+                            Case co_GrdGcGrp
                                 ' The clear keeps the group's first row (column 1 = 0) and deletes
                                 ' its follow-on rows. Inserts place those below the first row, so
                                 ' lLopGrid still points at the kept row afterwards.
                                 Call set_gc_Clear(iRow, grdGcGrp)
-                            Case 1
+                            Case co_GrdGcGrpSz
                                 Call set_gc_Clear(iRow, grdGcGrpSz)
-                            Case 2
+                            Case co_GrdGcGrpPan
                                 Call set_gc_Clear(iRow, grdGcGrpPan)
                         End Select
                         iRow2 = lLopGrid

@@ -106,7 +106,7 @@ Partial Public Class ucGcGrp
         Dim i As Integer
 
         ' The group key is the ucGcGrp ID and the selection group joined by ";".
-        basStrucCode.struc_Gc_LoadGroup(pub_sGrdGcGrpOpt(0) & ";" & pub_sGrdGcGrpOpt(3), pub_Gc, pub_cn)
+        basStrucCode.struc_Gc_LoadGroup(pub_sGrdGcGrpOpt(co_GrdGcGrpOpt_Func) & ";" & pub_sGrdGcGrpOpt(co_GrdGcGrpOpt_GrpRef), pub_Gc, pub_cn)
 
         For i = 0 To UBound(pub_Gc)
             ' Each gc falls in at most one count, and MultPan and MultSz both "1" counts as Sz.
@@ -126,9 +126,9 @@ Partial Public Class ucGcGrp
         as_sGrdGcGrpOpt = Split(sParam, ";")
         ' Five slots always exist and start as "", so missing trailing fields read as "". More
         ' than five fields raise an index error in the copy below.
-        ReDim Preserve pub_sGrdGcGrpOpt(4)
+        ReDim Preserve pub_sGrdGcGrpOpt(co_GrdGcGrpOpt_Max)
 
-        For i = 0 To 4
+        For i = 0 To co_GrdGcGrpOpt_Max
             pub_sGrdGcGrpOpt(i) = "" 'Initialize variable
         Next
 
@@ -502,15 +502,15 @@ Partial Public Class ucGcGrp
                             ' Concatenating with "" makes the parameter a String that is never
                             ' Nothing, so it is always bound to the ? placeholder. TBL_USR_NAME
                             ' and TBL_GRM_TYPE leave oSQLParam as Nothing and bind no parameter.
-                            oSQLParam = basSec.sDvn("FB", pub_sGrdGcGrpOpt(4)) & ""
+                            oSQLParam = basSec.sDvn("FB", pub_sGrdGcGrpOpt(co_GrdGcGrpOpt_Dvn)) & ""
                         Case "TBL_KS_REF"
                             sSQL = "SELECT Ks.KsID, Ks.Ref, Ks.Ref AS Descr FROM Ks WHERE Ks.Dvn = ? ORDER BY Ks.Ref"
-                            oSQLParam = basSec.sDvn("KS", pub_sGrdGcGrpOpt(4)) & ""
+                            oSQLParam = basSec.sDvn("KS", pub_sGrdGcGrpOpt(co_GrdGcGrpOpt_Dvn)) & ""
                         Case "TBL_USR_NAME"
                             sSQL = "SELECT Usr.UsrID, Usr.Init, Usr.Name FROM Usr ORDER BY Usr.Act DESC, Usr.Init"
                         Case "TBL_SC_REF"
                             sSQL = "SELECT Sc.ScID, Sc.Ref, Sc.Ref AS Descr FROM Sc WHERE Sc.Dvn = ? ORDER BY Sc.Ref"
-                            oSQLParam = basSec.sDvn("SC", pub_sGrdGcGrpOpt(4)) & ""
+                            oSQLParam = basSec.sDvn("SC", pub_sGrdGcGrpOpt(co_GrdGcGrpOpt_Dvn)) & ""
                         Case "TBL_GRM_TYPE"
                             sSQL = "SELECT GrmType.GrmTypeID, GrmType.Ref, GrmType.Descr FROM GrmType ORDER BY GrmType.Act DESC, GrmType.Ref"
                     End Select

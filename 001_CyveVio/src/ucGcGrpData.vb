@@ -421,11 +421,11 @@ Partial Public Class ucGcGrp
             For X = 0 To 2
                 Select Case X
                     Case 0
-                        load_grd_Col(0, 5, "Value", grdGcGrp)
+                        load_grd_Col(co_GrdGcGrp, 5, "Value", grdGcGrp)
                     Case 1
-                        load_grd_Col(1, 25, pub_sGrdGcGrpOpt(1), grdGcGrpSz)
+                        load_grd_Col(co_GrdGcGrpSz, 25, pub_sGrdGcGrpOpt(co_GrdGcGrpSzHead), grdGcGrpSz)
                     Case 2
-                        load_grd_Col(2, 25, pub_sGrdGcGrpOpt(2), grdGcGrpPan)
+                        load_grd_Col(co_GrdGcGrpPan, 25, pub_sGrdGcGrpOpt(co_GrdGcGrpPanHead), grdGcGrpPan)
                 End Select
             Next
         End If
