@@ -45,11 +45,11 @@ Partial Module basStrucCode
 	Public Sub struc_FbYn_Load(ByVal sParam As String, ByRef strucFbYn() As struc_FbYn, ByRef cn As OleDbConnection)
 		' sParam is "0;FbId". "0" is the only table choice, so any other first part leaves the
 		' command empty. Rows come ordered by YnNum.
-		Dim com As OleDbCommand
+		Dim cmd As OleDbCommand
 		Dim da As OleDbDataAdapter
 		Dim dr As OleDbDataReader
 		Dim ds As DataSet
-		Dim Cmd As String
+		Dim sSql As String
 		Dim sRetParam() As String
 		Dim sTable As String
 		Dim I As Integer
@@ -57,22 +57,22 @@ Partial Module basStrucCode
 		'--
 		' sparam ref: FbYn;iFbId;sNext
 		sRetParam = Split(sParam, ";")
-		Cmd = ""
+		sSql = ""
 		sTable = ""
 		Open_Stock = False
 		Select Case sRetParam(0)
 			Case "0" ' FbYn
 				' 2005Dec16: from sYnID to sYnNum ordering
 				sTable = "FbYn"
-				Cmd = "SELECT * FROM FbYn WHERE FbYn.FbID = ? ORDER BY FbYn.YnNum"
+				sSql = "SELECT * FROM FbYn WHERE FbYn.FbID = ? ORDER BY FbYn.YnNum"
 		End Select
 
 		da = New OleDbDataAdapter
-		com = New OleDbCommand(Cmd, cn)
+		cmd = New OleDbCommand(sSql, cn)
 		If sTable = "FbYn" Then
-			com.Parameters.AddWithValue("@FbID", CInt(sRetParam(1)))
+			cmd.Parameters.AddWithValue("@FbID", CInt(sRetParam(1)))
 		End If
-		da.SelectCommand = com
+		da.SelectCommand = cmd
 		da.TableMappings.Add("Table", sTable)
 		ds = New DataSet
 		da.Fill(ds)
@@ -87,9 +87,9 @@ Partial Module basStrucCode
 					strucFbYn(I).iYnNum = CInt(.Item("YnNum"))
 					strucFbYn(I).iEnds = CInt(.Item("Ends"))
 					strucFbYn(I).rPct = CDbl(.Item("Pct"))
-					Cmd = "SELECT Yn.Ref, Yn.Descr FROM Yn WHERE Yn.YnID = " & .Item("YnId").ToString
-					com = New OleDbCommand(Cmd, cn)
-					dr = com.ExecuteReader
+					sSql = "SELECT Yn.Ref, Yn.Descr FROM Yn WHERE Yn.YnID = " & .Item("YnId").ToString
+					cmd = New OleDbCommand(sSql, cn)
+					dr = cmd.ExecuteReader
 					Open_Stock = True
 					' A yarn missing from Yn leaves a blank ref and description. If several rows
 					' match, the last one read is kept.
@@ -131,22 +131,22 @@ Partial Module basStrucCode
 	Public Sub struc_FbPanSz_Load(ByVal sParam As String, ByRef strucFbPanSz() As struc_FbPanSz, ByRef cn As OleDbConnection)
 		' sParam's first part is the FbId. With no rows one blank entry is returned, so callers
 		' can read element 0.
-		Dim com As OleDbCommand
+		Dim cmd As OleDbCommand
 		Dim da As OleDbDataAdapter
 		Dim ds As DataSet
 		Dim I As Integer
-		Dim Cmd As String
+		Dim sSql As String
 		Dim sRetParam() As String
 		'--
 		' sparam ref: FbId
 		sRetParam = Split(sParam, ";")
-		Cmd = ""
-		Cmd = "SELECT * FROM FbPanSz WHERE FbPanSz.FbID = ?"
+		sSql = ""
+		sSql = "SELECT * FROM FbPanSz WHERE FbPanSz.FbID = ?"
 
 		da = New OleDbDataAdapter
-		com = New OleDbCommand(Cmd, cn)
-		com.Parameters.AddWithValue("@FbID", CInt(sRetParam(0)))
-		da.SelectCommand = com
+		cmd = New OleDbCommand(sSql, cn)
+		cmd.Parameters.AddWithValue("@FbID", CInt(sRetParam(0)))
+		da.SelectCommand = cmd
 		da.TableMappings.Add("Table", "FbPanSz")
 		ds = New DataSet
 		da.Fill(ds)
@@ -337,12 +337,12 @@ Partial Module basStrucCode
 		' sParam is "GcRef;GcId": a nonblank GcRef takes the GcID from Gc, otherwise the second
 		' part is used. An unknown GcRef leaves GcID 0.
 		Dim iReturn As Integer
-		Dim com As OleDbCommand
+		Dim cmd As OleDbCommand
 		Dim dr As OleDbDataReader
 		Dim iGcID As Integer
 		Dim sMK6Info As String
 		Dim sRetParam() As String
-		Dim Cmd As String
+		Dim sSql As String
 		'----------------
 		' First use strucGcItem.sRef locate if Ref exist, if not
 		'   ins with GcId from gc.Ref
@@ -352,10 +352,10 @@ Partial Module basStrucCode
 		iGcID = 0
 		If sRetParam(0).ToString.Trim <> "" Then
 			' GcItem with GcID from gc.Ref
-			Cmd = "SELECT Gc.GcID, Gc.MK6Info FROM Gc WHERE Gc.Ref = ?"
-			com = New OleDbCommand(Cmd, cn)
-			com.Parameters.AddWithValue("@Ref", sRetParam(0).ToString.Trim)
-			dr = com.ExecuteReader
+			sSql = "SELECT Gc.GcID, Gc.MK6Info FROM Gc WHERE Gc.Ref = ?"
+			cmd = New OleDbCommand(sSql, cn)
+			cmd.Parameters.AddWithValue("@Ref", sRetParam(0).ToString.Trim)
+			dr = cmd.ExecuteReader
 			If dr.HasRows Then
 				Do While dr.Read
 					iGcID = CInt(dr.Item(0))
@@ -367,7 +367,7 @@ Partial Module basStrucCode
 		Else
 			iGcID = CInt(sRetParam(1).ToString.Trim)
 		End If
-		Cmd = "INSERT INTO GcItem (GcId, Ref, Act, UpdTime, UsrID, " _
+		sSql = "INSERT INTO GcItem (GcId, Ref, Act, UpdTime, UsrID, " _
 			& "Descr, MK6Info, Lng" _
 			& ") VALUES (" _
 			& iGcID.ToString _
@@ -379,26 +379,26 @@ Partial Module basStrucCode
 			& ", ?" _
 			& ", " & strucGcItem(0).iLng.ToString _
 			& ")"
-		com = New OleDbCommand(Cmd, cn)
-		com.Parameters.AddWithValue("@Ref", strucGcItem(0).sRef)
-		com.Parameters.AddWithValue("@Act", strucGcItem(0).sAct)
-		com.Parameters.AddWithValue("@Descr", strucGcItem(0).sDescr)
+		cmd = New OleDbCommand(sSql, cn)
+		cmd.Parameters.AddWithValue("@Ref", strucGcItem(0).sRef)
+		cmd.Parameters.AddWithValue("@Act", strucGcItem(0).sAct)
+		cmd.Parameters.AddWithValue("@Descr", strucGcItem(0).sDescr)
 		' OleDb binds ? markers by position, not by name, so these must be added in the same order
 		' as the ? marks in the INSERT.
-		com.Parameters.AddWithValue("@MK6Info", strucGcItem(0).sMK6Info)
+		cmd.Parameters.AddWithValue("@MK6Info", strucGcItem(0).sMK6Info)
 		'  execute the SQL command
-		dr = com.ExecuteReader
+		dr = cmd.ExecuteReader
 		dr.Close()
 		' locate the GcItem_ID
-		Cmd = "SELECT GcItem.GcItemID" _
+		sSql = "SELECT GcItem.GcItemID" _
 			& " FROM GcItem" _
 			& " WHERE GcItem.GcID = " & iGcID.ToString _
 			& " AND GcItem.Ref = ?"
 		' The new ID is found again by GcID and Ref. If several items share them, the last one
 		' read is returned.
-		com = New OleDbCommand(Cmd, cn)
-		com.Parameters.AddWithValue("@Ref", strucGcItem(0).sRef)
-		dr = com.ExecuteReader
+		cmd = New OleDbCommand(sSql, cn)
+		cmd.Parameters.AddWithValue("@Ref", strucGcItem(0).sRef)
+		dr = cmd.ExecuteReader
 		If dr.HasRows Then
 			Do While dr.Read
 				iReturn = CInt(dr.Item(0))
@@ -523,10 +523,10 @@ Partial Module basStrucCode
 		' sParam is "GcRef;GcId;SortColumn" and needs all three parts. With GcRef "GCITEMID" the
 		' second part is a single GcItemID and no ORDER BY is added. An unknown GcRef leaves the
 		' GcID at 0.
-		Dim com As OleDbCommand
+		Dim cmd As OleDbCommand
 		Dim da As OleDbDataAdapter
 		Dim ds As DataSet
-		Dim Cmd As String
+		Dim sSql As String
 		Dim sRetParam() As String
 		Dim I As Integer
 		Dim iGcId As Integer
@@ -548,7 +548,7 @@ Partial Module basStrucCode
 		sSysKsSclMixFash_Even = ""
 		sSysKsSclMixFash_Odd = ""
 		da = New OleDbDataAdapter
-		Cmd = ""
+		sSql = ""
 		sMK6Info = ""
 		iGcId = 0
 		Open_Yn = True
@@ -557,10 +557,10 @@ Partial Module basStrucCode
 		'--------------------
 		If sRetParam(0).ToString.Trim <> "" And sRetParam(0).ToString.Trim <> "GCITEMID" Then
 			' GcItem with GcID from gc.Ref
-			Cmd = "SELECT Gc.GcID, Gc.MK6Info FROM Gc" & " WHERE Gc.Ref = ?"
-			com = New OleDbCommand(Cmd, cn)
-			com.Parameters.AddWithValue("@Ref", sRetParam(0).ToString.Trim)
-			Dim drGc As OleDbDataReader = com.ExecuteReader
+			sSql = "SELECT Gc.GcID, Gc.MK6Info FROM Gc" & " WHERE Gc.Ref = ?"
+			cmd = New OleDbCommand(sSql, cn)
+			cmd.Parameters.AddWithValue("@Ref", sRetParam(0).ToString.Trim)
+			Dim drGc As OleDbDataReader = cmd.ExecuteReader
 			If drGc.HasRows Then
 				Do While drGc.Read
 					iGcId = CInt(drGc.Item(0))
@@ -577,9 +577,9 @@ Partial Module basStrucCode
 		' order.
 		If sRetParam(2) = "Ref" Then
 			' Get the Yn/Ln
-			Cmd = "SELECT Gc.TypeInf FROM Gc WHERE Gc.GcID = " & iGcId.ToString.Trim
-			com = New OleDbCommand(Cmd, cn)
-			drYn = com.ExecuteReader
+			sSql = "SELECT Gc.TypeInf FROM Gc WHERE Gc.GcID = " & iGcId.ToString.Trim
+			cmd = New OleDbCommand(sSql, cn)
+			drYn = cmd.ExecuteReader
 			Do While drYn.Read
 				If IsDBNull(drYn.Item(0)) Then
 					Open_Yn = True
@@ -595,17 +595,17 @@ Partial Module basStrucCode
 		'  Retrieve the GcItems
 		'--------------------
 		If sRetParam(0).ToString.Trim = "GCITEMID" Then
-			Cmd = "SELECT GcItem.GcItemID, GcItem.Ref, GcItem.Descr, GcItem.Act," & " GcItem.MK6Info, GcItem.Lng, GcItem.UsrID" & " FROM GcItem" & " WHERE GcItem.GcItemID = " & iGcId.ToString
+			sSql = "SELECT GcItem.GcItemID, GcItem.Ref, GcItem.Descr, GcItem.Act," & " GcItem.MK6Info, GcItem.Lng, GcItem.UsrID" & " FROM GcItem" & " WHERE GcItem.GcItemID = " & iGcId.ToString
 		Else
-			Cmd = "SELECT GcItem.GcItemID, GcItem.Ref, GcItem.Descr, GcItem.Act," & " GcItem.MK6Info, GcItem.Lng, GcItem.UsrID" & " FROM GcItem" & " WHERE GcItem.GcID = " & iGcId.ToString
+			sSql = "SELECT GcItem.GcItemID, GcItem.Ref, GcItem.Descr, GcItem.Act," & " GcItem.MK6Info, GcItem.Lng, GcItem.UsrID" & " FROM GcItem" & " WHERE GcItem.GcID = " & iGcId.ToString
 			If Open_Yn Then
 				' The third part of sParam goes straight into ORDER BY, so it must be a GcItem
 				' column name.
-				Cmd = Cmd & " ORDER BY GcItem." & sRetParam(2).ToString.Trim
+				sSql = sSql & " ORDER BY GcItem." & sRetParam(2).ToString.Trim
 			Else
 				' When the group's TypeInf is 1, adding 0 sorts the column as a number (e.g. "2"
 				' before "10") instead of as text.
-				Cmd = Cmd & " ORDER BY (GcItem." & sRetParam(2).ToString.Trim & "+0)"
+				sSql = sSql & " ORDER BY (GcItem." & sRetParam(2).ToString.Trim & "+0)"
 			End If
 		End If
 		If sRetParam(0) = "SYS_KS_SCLMIXFASH" Then
@@ -615,8 +615,8 @@ Partial Module basStrucCode
 			sSysKsSclMixFash_Even = lngReturnTxt(My.Settings.Lng, 658, cn)
 			sSysKsSclMixFash_Odd = lngReturnTxt(My.Settings.Lng, 659, cn)
 		End If
-		com = New OleDbCommand(Cmd, cn)
-		da.SelectCommand = com
+		cmd = New OleDbCommand(sSql, cn)
+		da.SelectCommand = cmd
 		da.TableMappings.Add("Table", "GcItem")
 		ds = New DataSet
 		da.Fill(ds)
