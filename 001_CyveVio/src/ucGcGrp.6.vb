@@ -244,32 +244,32 @@ Partial Public Class ucGcGrp
     Public Delegate Sub ucGcGrp_CloseEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub ucGcGrpTabChangeEventHandler(ByVal iIndex As Integer)
     Private Sub grdGcGrp_FetchRowStyle(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles grdGcGrp.FetchRowStyle
-        Static fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
-        Static fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
+        Static fntItalic As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
+        Static fntNormal As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
         ' A non-empty column 3 marks an inherited row and shows it in italics. Other rows get the
         ' plain font.
         If Me.grdGcGrp.Item(e.Row, 3) = "" Then
-            e.CellStyle.Font = fntBld
+            e.CellStyle.Font = fntNormal
         Else
-            e.CellStyle.Font = fnt
+            e.CellStyle.Font = fntItalic
         End If
     End Sub
     Private Sub grdGcGrpPan_FetchRowStyle(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles grdGcGrpPan.FetchRowStyle
-        Static fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
-        Static fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
+        Static fntItalic As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
+        Static fntNormal As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
         If Me.grdGcGrpPan.Item(e.Row, 3) = "" Then
-            e.CellStyle.Font = fntBld
+            e.CellStyle.Font = fntNormal
         Else
-            e.CellStyle.Font = fnt
+            e.CellStyle.Font = fntItalic
         End If
     End Sub
     Private Sub grdGcGrpSz_FetchRowStyle(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles grdGcGrpSz.FetchRowStyle
-        Static fnt As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
-        Static fntBld As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
+        Static fntItalic As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size, FontStyle.Italic)
+        Static fntNormal As New Font(Me.grdGcGrp.Font.Name, Me.grdGcGrp.Font.Size)
         If Me.grdGcGrpSz.Item(e.Row, 3) = "" Then
-            e.CellStyle.Font = fntBld
+            e.CellStyle.Font = fntNormal
         Else
-            e.CellStyle.Font = fnt
+            e.CellStyle.Font = fntItalic
         End If
     End Sub
 

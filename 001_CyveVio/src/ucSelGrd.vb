@@ -30,7 +30,7 @@ Public Class ucSelGrd
         Dim i As Integer
         Dim da As OleDbDataAdapter
         Dim cmd As OleDbCommand
-        Dim objCorporation As Object
+        Dim dsSel As DataSet
         Dim sField, sSql, sSqlTable As String
         Dim clmns() As C1.Win.C1TrueDBGrid.C1DataColumn
         Dim myreader As OleDb.OleDbDataReader
@@ -68,10 +68,10 @@ Public Class ucSelGrd
         cmd = New OleDb.OleDbCommand(sSql, connection)
         da.SelectCommand = cmd
         da.TableMappings.Add("Table", sSqlTable)
-        objCorporation = New DataSet
-        da.Fill(objCorporation)
+        dsSel = New DataSet
+        da.Fill(dsSel)
         da.Dispose()
-        grdSel.SetDataBinding(objCorporation, sSqlTable)
+        grdSel.SetDataBinding(dsSel, sSqlTable)
         grdSel.Rebind(False)
         ' Sorting would reorder rows away from bSel and iSel, which are indexed by the grid row.
         grdSel.AllowSort = False
