@@ -86,7 +86,7 @@ Partial Public Class ucGcGrp
             sNextWhat = saveMove(iDir, True)
         ElseIf sNA <> "" Then
             ' While the flag is kept, the move happens without writing the edited values back.
-            Dim sWhat As String = saveMove(iDir, True)
+            saveMove(iDir, True)
         Else
             MsgBox(lngReturnTxt(My.Settings.lng, 561, pub_cn), MsgBoxStyle.Critical, lngReturnTxt(My.Settings.lng, 8, pub_cn))
         End If
@@ -117,7 +117,7 @@ Partial Public Class ucGcGrp
                         bGotWk = False
                     Else
                         iRowX = CInt(grdGcGrp(grdGcGrp.Row, 0))
-                        iRow1 = grdGcGrp.Row + 0
+                        iRow1 = grdGcGrp.Row
                         Do
                             iRow1 = iRow1 - 1
                             ' The edge test stops the walk at row 0 (or the last row on the way
@@ -135,7 +135,7 @@ Partial Public Class ucGcGrp
                         bGotWk = True
                     Else
                         iRowX = CInt(grdGcGrpPan(grdGcGrpPan.Row, 0))
-                        iPanRow1 = grdGcGrpPan.Row + 0
+                        iPanRow1 = grdGcGrpPan.Row
                         Do
                             iPanRow1 = iPanRow1 - 1
                             If iRowX <> grdGcGrpPan(iPanRow1, 0) Then
@@ -151,7 +151,7 @@ Partial Public Class ucGcGrp
                         bGotWk = True
                     Else
                         iRowX = CInt(grdGcGrpSz(grdGcGrpSz.Row, 0))
-                        iSzRow1 = grdGcGrpSz.Row + 0
+                        iSzRow1 = grdGcGrpSz.Row
                         Do
                             iSzRow1 = iSzRow1 - 1
                             If iRowX <> grdGcGrpSz(iSzRow1, 0) Then
@@ -190,7 +190,7 @@ Partial Public Class ucGcGrp
                         bGotWk = True
                     Else
                         iRowX = CInt(grdGcGrp(grdGcGrp.Row, 0))
-                        iRow1 = grdGcGrp.Row + 0
+                        iRow1 = grdGcGrp.Row
                         Do
                             iRow1 = iRow1 + 1
                             If iRowX <> grdGcGrp(iRow1, 0) Then
@@ -206,7 +206,7 @@ Partial Public Class ucGcGrp
                         bGotWk = True
                     Else
                         iRowX = CInt(grdGcGrpPan(grdGcGrpPan.Row, 0))
-                        iPanRow1 = grdGcGrpPan.Row + 0
+                        iPanRow1 = grdGcGrpPan.Row
                         Do
                             iPanRow1 = iPanRow1 + 1
                             If iRowX <> grdGcGrpPan(iPanRow1, 0) Then
@@ -222,7 +222,7 @@ Partial Public Class ucGcGrp
                         bGotWk = False
                     Else
                         iRowX = CInt(grdGcGrpSz(grdGcGrpSz.Row, 0))
-                        iSzRow1 = grdGcGrpSz.Row + 0
+                        iSzRow1 = grdGcGrpSz.Row
                         Do
                             iSzRow1 = iSzRow1 + 1
                             If iRowX <> grdGcGrpSz(iSzRow1, 0) Then
