@@ -168,7 +168,7 @@ Public Class frmSettings
         'get app directory
         sDir = My.Application.Info.DirectoryPath
 
-        Dim sLines() As C1.Win.C1TrueDBGrid.C1DataColumn
+        Dim clmNew() As C1.Win.C1TrueDBGrid.C1DataColumn
         Dim iCount As Integer
 
         Dim oSR As IO.StreamReader
@@ -446,12 +446,12 @@ Public Class frmSettings
         ' Columns are added only when the grid has none, so loading again does not add a second
         ' pair.
         If grdAutoCorrect.Columns.Count = 0 Then
-            ReDim sLines(1)
-            For iCount = 0 To UBound(sLines)
-                sLines(iCount) = New C1.Win.C1TrueDBGrid.C1DataColumn
-                grdAutoCorrect.Columns.Insert(grdAutoCorrect.Columns.Count, sLines(iCount))
+            ReDim clmNew(1)
+            For iCount = 0 To UBound(clmNew)
+                clmNew(iCount) = New C1.Win.C1TrueDBGrid.C1DataColumn
+                grdAutoCorrect.Columns.Insert(grdAutoCorrect.Columns.Count, clmNew(iCount))
             Next
-            Erase sLines
+            Erase clmNew
 
             grdAutoCorrect.SetDataBinding()
 
