@@ -274,21 +274,21 @@ Partial Module basStrucCode
     End Sub
 
     ''' <summary>
-    ''' Writes iAa in binary into sAa, lowest bit first, and leaves iAa at 0. Example: 6 gives
-    ''' "011"; 0 gives an empty string.
+    ''' Writes iValue in binary into sBits, lowest bit first, and leaves iValue at 0. Example: 6
+    ''' gives "011"; 0 gives an empty string.
     ''' </summary>
-    Private Sub struc_FloKnitProgLine_Conbin(ByRef iAa As Integer, ByRef sAa As String)
+    Private Sub struc_FloKnitProgLine_Conbin(ByRef iValue As Integer, ByRef sBits As String)
 
-        Dim rAa As Single, iBb As Integer
-        Dim sCc As String
+        Dim rRemainder As Single, iHalf As Integer
+        Dim sBit As String
 
-        sAa = ""
-        Do While iAa
-            iBb = Int(iAa / 2)
-            rAa = (iAa / 2) - Int(iAa / 2)
-            sCc = If(rAa = 0, "0", "1")
-            sAa = sAa & sCc
-            iAa = iBb
+        sBits = ""
+        Do While iValue
+            iHalf = Int(iValue / 2)
+            rRemainder = (iValue / 2) - Int(iValue / 2)
+            sBit = If(rRemainder = 0, "0", "1")
+            sBits = sBits & sBit
+            iValue = iHalf
         Loop
 
 
