@@ -259,25 +259,25 @@ Public Class frmMain
         Else
             struc_Settings_Load(pub_SettingsGlobal, pub_SettingsPeddle, "")
 
-            Dim sSettingsFile As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\BRASAZA\" & "EasyTranscription\" & "AutoCorrect.settings"
-            If IO.File.Exists(sSettingsFile) = True Then
+            Dim sAutoCorrectFile As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\BRASAZA\" & "EasyTranscription\" & "AutoCorrect.settings"
+            If IO.File.Exists(sAutoCorrectFile) = True Then
 
                 ' AutoCorrect.settings holds pairs of lines: search text, then its replacement.
                 ' With an odd line count, the last search text is paired with Nothing, because
                 ' ReadLine returns Nothing at end of file.
-                Dim strstrm1 As New IO.StreamReader(sSettingsFile)
+                Dim objStreamReader As New IO.StreamReader(sAutoCorrectFile)
                 ' The list is cleared first, so reloading after the settings dialog replaces the
                 ' entries instead of adding to them.
                 C1SpellChecker.AutoReplaceList.Clear()
-                Do While strstrm1.Peek <> -1
+                Do While objStreamReader.Peek <> -1
                     Dim sSearch As String
                     Dim sReplace As String
-                    sSearch = strstrm1.ReadLine
-                    sReplace = strstrm1.ReadLine
+                    sSearch = objStreamReader.ReadLine
+                    sReplace = objStreamReader.ReadLine
                     C1SpellChecker.AutoReplaceList.Add(sSearch, sReplace)
 
                 Loop
-                strstrm1.Close()
+                objStreamReader.Close()
 
             End If
 
