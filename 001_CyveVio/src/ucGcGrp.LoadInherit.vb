@@ -3,16 +3,16 @@ Partial Public Class ucGcGrp
 
     Public Sub Load_GrdsWithInherit(ByVal sLoadFrom As String, ByVal iNos As Integer, _
                        ByVal iNumPan As Integer, ByVal sPanInh As String, ByVal sSzInh As String)
-        Dim i As Integer, j As Integer, cT As Integer
+        Dim i As Integer, j As Integer, iItemPos As Integer
         Dim sGc As String, iStp As Integer, bLoadHit As Boolean
-        Dim sGcIteMItm() As String, sGcIteMItm1() As String
+        Dim asGcRow() As String, asLoadEntry() As String
         Dim iItemId As Integer
-        Dim str() As String = Split(sLoadFrom, "|")
-        Dim iYdx As Integer
+        Dim asLoadFrom() As String = Split(sLoadFrom, "|")
+        Dim iLastLoad As Integer
         Dim stItm() As struc_GcGrpItem
         ' DONOTLOAD makes the load loop run once. The entries after the marker are then parsed
         ' locally instead of through struc_GcArea_Load.
-        If str(0) = "DONOTLOAD" Then iYdx = 0 Else iYdx = UBound(str)
+        If asLoadFrom(0) = "DONOTLOAD" Then iLastLoad = 0 Else iLastLoad = UBound(asLoadFrom)
 
         ' The ReDim followed by a resize to 0 leaves an empty array that is not Nothing.
         ReDim stItm(0)
@@ -28,20 +28,20 @@ Partial Public Class ucGcGrp
         '********************************************************
         '      LOAD STAR
         '********************************************************
-        For i = 0 To iYdx
+        For i = 0 To iLastLoad
             Dim sSzStr() As String
-            sSzStr = Split(str(i), ";")
-            If str(0) = "DONOTLOAD" Then
+            sSzStr = Split(asLoadFrom(i), ";")
+            If asLoadFrom(0) = "DONOTLOAD" Then
                 ' One area slot per entry after the marker. The first character of each entry
                 ' serves as both area and type, and the rest becomes the code info.
-                Array.Resize(stAcr, UBound(str))
-                For j = 1 To UBound(str)
-                    stAcr(j - 1).sArea = str(j).Substring(0, 1)
-                    stAcr(j - 1).sType = str(j).Substring(0, 1)
-                    stAcr(j - 1).sGcInfo = str(j).Substring(1)
+                Array.Resize(stAcr, UBound(asLoadFrom))
+                For j = 1 To UBound(asLoadFrom)
+                    stAcr(j - 1).sArea = asLoadFrom(j).Substring(0, 1)
+                    stAcr(j - 1).sType = asLoadFrom(j).Substring(0, 1)
+                    stAcr(j - 1).sGcInfo = asLoadFrom(j).Substring(1)
                 Next j
             Else
-                Call struc_GcArea_Load(str(i) & ";", stAcr, pub_cn)
+                Call struc_GcArea_Load(asLoadFrom(i) & ";", stAcr, pub_cn)
             End If
         Next
         '********************************************************
@@ -86,29 +86,29 @@ Partial Public Class ucGcGrp
             For up = 0 To get_gc_Ubound()
                 ' Field 0 is the grid index (0, 1 or 2 as text), field 1 is the code id and field
                 ' 3 is the function type that picks the branch below.
-                sGcIteMItm = Split(get_gc_GetRow(up, False), ";")
+                asGcRow = Split(get_gc_GetRow(up, False), ";")
 
-                If sGcIteMItm(0) = iEd.ToString Then
+                If asGcRow(0) = iEd.ToString Then
 
-                    Dim iOne As Integer, iTwo As Integer
+                    Dim iLast As Integer, iFirst As Integer
                     ' With inheritance every entry from the first is walked in order. Without it
                     ' only the last entry is read.
                     If bLoadHit = True Then
-                        iOne = UBound(str) : iTwo = 0
+                        iLast = UBound(asLoadFrom) : iFirst = 0
                     Else
-                        iOne = UBound(str) : iTwo = UBound(str)
+                        iLast = UBound(asLoadFrom) : iFirst = UBound(asLoadFrom)
                     End If
-                    For up2 = iTwo To iOne
+                    For up2 = iFirst To iLast
 
 
-                        sGcIteMItm1 = Split(str(up2), ";")
+                        asLoadEntry = Split(asLoadFrom(up2), ";")
                         sGc = ""
 
                         'IF LOAD HIT TRUE THEN 1ST TIME IS LOADED AND PREVIOUS FLAG LOADED IS TRUE
 
                         For up3 = 0 To UBound(stAcr)
                             If stAcr(up3).sType = sAcr _
-                            And stAcr(up3).sArea = sGcIteMItm1(0) Then
+                            And stAcr(up3).sArea = asLoadEntry(0) Then
                                 sGc = stAcr(up3).sGcInfo : Exit For
                             End If
                         Next up3
@@ -123,14 +123,14 @@ Partial Public Class ucGcGrp
                             ' the code id in element 0 to match field 1 of the grid row.
                             sGcItemLine = Split(Mid(sCodeLine(up1), 2), ";")
                             '***************************************************************
-                            If sGcItemLine(0) = sGcIteMItm(1) Then
+                            If sGcItemLine(0) = asGcRow(1) Then
 
-                                If sGcIteMItm(3) = "EXT_FLOK_FUNC" _
+                                If asGcRow(3) = "EXT_FLOK_FUNC" _
                                 AndAlso CDbl(sGcItemLine(1)) > 0 Then
                                     Call struc_GcGrpItem_Load("FK;" & sGcItemLine(1), 0, 0, stItm, pub_cn)
                                 End If
 
-                                If sGcIteMItm(3) = "" Then
+                                If asGcRow(3) = "" Then
                                     ' Each row takes (iStp + 1) * 2 elements and reads only the
                                     ' odd offsets i+1, i+3 and so on, so one value per size or
                                     ' panel shares a row. With iNos = 2 the step is 4: row one
@@ -149,10 +149,10 @@ Partial Public Class ucGcGrp
                                         Next j
                                         ' The area code is passed only for entries before the
                                         ' last, which are the inherited ones; the last entry
-                                        ' passes "". When bLoadHit is False, iTwo equals iOne, so
+                                        ' passes "". When bLoadHit is False, iFirst equals iLast, so
                                         ' no row from this grid is marked.
-                                        If bLoadHit = True And up2 < iOne Then
-                                            set_gc_Row(up, sGcIteMItm1(0), sGcGrp, sGcInf)
+                                        If bLoadHit = True And up2 < iLast Then
+                                            set_gc_Row(up, asLoadEntry(0), sGcGrp, sGcInf)
                                         Else
                                             set_gc_Row(up, "", sGcGrp, sGcInf)
                                         End If
@@ -168,8 +168,8 @@ Partial Public Class ucGcGrp
 
                                             Dim sGcRef1 As String = "", sGcItemRef1 As String = ""
 
-                                            'If FLOK, i.e. sGcIteMItm(3)="SYS_FLOW_CODE_* FOR SYS_FLOK, MUST READ PAR ITEM REF ITEM ALSO
-                                            If sGcIteMItm(3) = "SYS_GEN_YES_NO" Then
+                                            'If FLOK, i.e. asGcRow(3)="SYS_FLOW_CODE_* FOR SYS_FLOK, MUST READ PAR ITEM REF ITEM ALSO
+                                            If asGcRow(3) = "SYS_GEN_YES_NO" Then
                                                 iItemId = iGcItemID("SYS_GEN_YES_NO", 0, sGcItemLine(i + 1 + (j * 2)), pub_cn)
                                                 If iItemId > 0 Then
                                                     GcItemRefDescr(iItemId, sGcRef1, sGcItemRef1, pub_cn)
@@ -184,11 +184,11 @@ Partial Public Class ucGcGrp
                                                     iItemId = -1
                                                 End Try
                                                 If iItemId <> -1 Then
-                                                    If sGcIteMItm(3) = "SYS_FLOW_CODE_" Then
-                                                        cT = struc_GcGrpItem_iItemPos("sGcId;" & iItemId.ToString, stItm)
-                                                        If cT <> -1 Then
-                                                            sGcRef1 = stItm(cT).sGcRef _
-                                                    : sGcItemRef1 = stItm(cT).sGcItemRef
+                                                    If asGcRow(3) = "SYS_FLOW_CODE_" Then
+                                                        iItemPos = struc_GcGrpItem_iItemPos("sGcId;" & iItemId.ToString, stItm)
+                                                        If iItemPos <> -1 Then
+                                                            sGcRef1 = stItm(iItemPos).sGcRef _
+                                                    : sGcItemRef1 = stItm(iItemPos).sGcItemRef
                                                         End If
                                                     Else
                                                         GcItemRefDescr(iItemId, sGcRef1, sGcItemRef1, pub_cn)
@@ -209,8 +209,8 @@ Partial Public Class ucGcGrp
                                                     IIf(Not sGcItemRef1 = "", sGcItemRef1, sGcRef1)
                                             End If
                                         Next j
-                                        If bLoadHit = True And up2 < iOne Then
-                                            set_gc_Row(up, sGcIteMItm1(0), sGcGrp, sGcInf)
+                                        If bLoadHit = True And up2 < iLast Then
+                                            set_gc_Row(up, asLoadEntry(0), sGcGrp, sGcInf)
                                         Else
                                             set_gc_Row(up, "", sGcGrp, sGcInf)
                                         End If
