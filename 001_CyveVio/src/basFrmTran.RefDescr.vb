@@ -515,8 +515,8 @@ Partial Module basFrmTran
         Dim bFirst As Boolean = False
         Dim cmd As OleDbCommand
         Dim rs As OleDbDataReader
-        Dim iGIDI As Integer = 0
-        Dim sGId As String = ""
+        Dim iFoundItemId As Integer = 0
+        Dim sGcId As String = ""
         Dim sSQL As String
         ' A non-empty group ref takes priority over iGcID. The group id then comes from the last
         ' Gc row matching that ref.
@@ -527,25 +527,25 @@ Partial Module basFrmTran
             rs = cmd.ExecuteReader
             bFirst = True
             Do While rs.Read
-                sGId = rs.Item(0).ToString.Trim
+                sGcId = rs.Item(0).ToString.Trim
             Loop
             rs.Close()
             bFirst = True
         Else
-            sGId = iGcID.ToString.Trim
+            sGcId = iGcID.ToString.Trim
         End If
 
         ' An empty or "0" group id skips the item query, so the function returns 0. Not finding
         ' the item also returns 0, not -1.
-        If sGId <> "" And sGId <> "0" Then
-            sSQL = "SELECT GcItem.GcItemId FROM GcItem WHERE GcItem.Ref = ? AND GcItem.GcId = " & sGId
+        If sGcId <> "" And sGcId <> "0" Then
+            sSQL = "SELECT GcItem.GcItemId FROM GcItem WHERE GcItem.Ref = ? AND GcItem.GcId = " & sGcId
             cmd = New OleDbCommand(sSQL, cn)
             ' A sGcItemRef of Nothing is matched as an empty ref.
             cmd.Parameters.AddWithValue("?", If(sGcItemRef, ""))
             rs = cmd.ExecuteReader
             bFirst = True
             Do While rs.Read
-                iGIDI = rs.Item(0).ToString.Trim
+                iFoundItemId = rs.Item(0).ToString.Trim
             Loop
             bFirst = True
         End If
@@ -556,7 +556,7 @@ Partial Module basFrmTran
             cmd.Dispose()
             rs.Close()
         End If
-        iGcItemID = iGIDI
+        iGcItemID = iFoundItemId
     End Function
 
 End Module

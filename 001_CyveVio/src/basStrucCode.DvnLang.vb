@@ -289,7 +289,7 @@ Module basStrucCode
         ' character is not "P".
         Dim iPos As Integer
         Dim rtnValue As Single = -1
-        Dim sGrmCmpSpla() As String
+        Dim asSclParts() As String
 
         If sBrasazaScl.StartsWith("@") = False Then
             iPos = struc_ScDtl_iItemPos("sSclBrasaza;" & sBrasazaScl, strucScDtl)
@@ -323,8 +323,8 @@ Module basStrucCode
             'Englische 1973
             If sBrasazaScl.Contains("-") = True Then
                 ' The lookup key is the text before the first "-", with the leading "@" included.
-                sGrmCmpSpla = Split(sBrasazaScl, "-")
-                iPos = struc_ScDtl_iItemPos("sSclBrasaza;" & sGrmCmpSpla(0), strucScDtl)
+                asSclParts = Split(sBrasazaScl, "-")
+                iPos = struc_ScDtl_iItemPos("sSclBrasaza;" & asSclParts(0), strucScDtl)
                 If iPos <> -1 Then
                     Select Case sBrasazaScl.Chars(1)
                         Case "P"c

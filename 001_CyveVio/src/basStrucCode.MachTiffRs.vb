@@ -282,7 +282,7 @@ Partial Module basStrucCode
         Next iPos
         Return iReturn
     End Function
-    Public Sub struc_RsStru_RsStruSz_RsCom_Copy(ByVal iIncWidths As Boolean, _
+    Public Sub struc_RsStru_RsStruSz_RsCom_Copy(ByVal bIncWidths As Boolean, _
                                                 ByVal iFromPos As Integer, _
                                                 ByVal iToPos As Integer, _
                                                 ByRef strucRs() As struc_Rs, _
@@ -323,8 +323,8 @@ Partial Module basStrucCode
                 strucRsStruSz(UBound(strucRsStruSz)).iPos = iToPos
                 strucRsStruSz(UBound(strucRsStruSz)).iSzId = strucRsStruSz(iPosSz).iSzId
                 strucRsStruSz(UBound(strucRsStruSz)).iRtStruId = strucRsStruSz(iPosSz).iRtStruId
-                ' Without iIncWidths the copied size rows get an empty sVerbSect.
-                If iIncWidths = True Then
+                ' Without bIncWidths the copied size rows get an empty sVerbSect.
+                If bIncWidths = True Then
                     strucRsStruSz(UBound(strucRsStruSz)).sVerbSect = strucRsStruSz(iPosSz).sVerbSect
                 Else
                     strucRsStruSz(UBound(strucRsStruSz)).sVerbSect = ""

@@ -14,7 +14,7 @@ Partial Module basStrucCode
         Dim bItemPos As Boolean
         'Parameters of GrpRef, Nos, Type, A
         sParamParts = Split(sParam, ";")
-        Dim sGcInd As Integer
+        Dim iGcInd As Integer
         sTemp = ""
         iPos = 0
         'Default to add (N = not add)
@@ -134,18 +134,18 @@ Partial Module basStrucCode
                                         Else
                                             ' CInt throws if the stored value is empty or not
                                             ' numeric.
-                                            sGcInd = CInt(sGcInfo(iCnt5 + 1 + (iCnt6 * 2)))
+                                            iGcInd = CInt(sGcInfo(iCnt5 + 1 + (iCnt6 * 2)))
                                             ' Values of 0 or less add nothing, not even a
                                             ' separator. The lists hold only the items that are
                                             ' set.
-                                            If sGcInd > 0 Then
-                                                basFrmTran.GcItemRefDescr(sGcInd, sTemp, sTemp2, cn)
+                                            If iGcInd > 0 Then
+                                                basFrmTran.GcItemRefDescr(iGcInd, sTemp, sTemp2, cn)
 
                                                 If strucGcGrpItem(iGrpItem).sGcItemId <> "" Or strucGcGrpItem(iGrpItem).sGcItemRef <> "" Then
                                                     strucGcGrpItem(iGrpItem).sGcItemId = strucGcGrpItem(iGrpItem).sGcItemId & ";"
                                                     strucGcGrpItem(iGrpItem).sGcItemRef = strucGcGrpItem(iGrpItem).sGcItemRef & ";"
                                                 End If
-                                                strucGcGrpItem(iGrpItem).sGcItemId = strucGcGrpItem(iGrpItem).sGcItemId & sGcInd.ToString
+                                                strucGcGrpItem(iGrpItem).sGcItemId = strucGcGrpItem(iGrpItem).sGcItemId & iGcInd.ToString
                                                 strucGcGrpItem(iGrpItem).sGcItemRef = strucGcGrpItem(iGrpItem).sGcItemRef & (sTemp.ToString).Trim
                                             End If
                                         End If

@@ -222,16 +222,16 @@ Partial Public Class ucGcGrp
         Return iRow2
     End Function
     Private Function get_gc_RowUsed(ByVal iLopRow As Integer, ByRef grd As C1.Win.C1TrueDBGrid.C1TrueDBGrid) As Boolean
-        Dim iRet As Boolean = False
+        Dim bUsed As Boolean = False
         Dim iLopCol As Integer
         For iLopCol = 4 To grd.Columns.Count - 1
             ' Only columns 4 onward count. Columns 0-3 always hold keys, even on an empty row.
             If grd.Item(iLopRow, iLopCol).ToString.Trim <> "" Then
-                iRet = True
+                bUsed = True
                 Exit For
             End If
         Next
-        Return iRet
+        Return bUsed
     End Function
 
     Public Sub get_pub_Gc_Row(ByVal sParam As String, ByRef sValues As String)

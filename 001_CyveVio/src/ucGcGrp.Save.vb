@@ -52,25 +52,25 @@ Partial Public Class ucGcGrp
             bNeedComplete = True
         End If
 
-        Dim sNA As String = ""
+        Dim sInherit As String = ""
         Select Case pub_iGrdForSel
-            Case 0 : sNA = grdGcGrp(grdGcGrp.Row, 3)
-            Case 2 : sNA = grdGcGrpPan(grdGcGrpPan.Row, 3)
-            Case 1 : sNA = grdGcGrpSz(grdGcGrpSz.Row, 3)
+            Case 0 : sInherit = grdGcGrp(grdGcGrp.Row, 3)
+            Case 2 : sInherit = grdGcGrpPan(grdGcGrpPan.Row, 3)
+            Case 1 : sInherit = grdGcGrpSz(grdGcGrpSz.Row, 3)
         End Select
         ' Column 3 holds a flag code. "SC", "KS" and "RS" add their own text, while any other
         ' non-empty code shows only the 560 prefix. Answering Yes clears the flag so the values
         ' can be saved.
-        If sNA <> "" Then
+        If sInherit <> "" Then
             Dim sErr As String = lngReturnTxt(My.Settings.lng, 560, pub_cn) & " "
-            Select Case sNA
+            Select Case sInherit
                 Case "SC" : sErr = sErr & lngReturnTxt(My.Settings.lng, 36, pub_cn)
                 Case "KS" : sErr = sErr & lngReturnTxt(My.Settings.lng, 43, pub_cn)
                 Case "RS" : sErr = sErr & lngReturnTxt(My.Settings.lng, 32, pub_cn)
             End Select
 
             If MsgBox(sErr, vbYesNo + vbCritical, lngReturnTxt(My.Settings.lng, 12, pub_cn)) = vbYes Then
-                sNA = ""
+                sInherit = ""
                 Select Case pub_iGrdForSel
                     Case 0 : grdGcGrp(grdGcGrp.Row, 3) = ""
                     Case 2 : grdGcGrpPan(grdGcGrpPan.Row, 3) = ""
@@ -81,10 +81,10 @@ Partial Public Class ucGcGrp
 
         ' Saving has to come before the move, because saveMove reopens the editor on another row
         ' and reloads the edit grids.
-        If bNeedComplete And sNA = "" Then
+        If bNeedComplete And sInherit = "" Then
             saveToGrdGc()
             sNextWhat = saveMove(iDir, True)
-        ElseIf sNA <> "" Then
+        ElseIf sInherit <> "" Then
             ' While the flag is kept, the move happens without writing the edited values back.
             saveMove(iDir, True)
         Else

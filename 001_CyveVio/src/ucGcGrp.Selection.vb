@@ -264,19 +264,19 @@ Partial Public Class ucGcGrp
         Dim i As Integer
 
         If rowIndex <> -1 And grdSel.Columns.Count > 0 Then
-            Dim iFunc As String = ""
+            Dim sMultSel As String = ""
             ' pub_iGrdForSel picks which grid's current GcPos (column 0) indexes pub_Gc. For any
-            ' other value iFunc stays "", and the click acts as a single selection without
+            ' other value sMultSel stays "", and the click acts as a single selection without
             ' auto-save.
             Select Case pub_iGrdForSel
-                Case 0 : iFunc = pub_Gc(grdGcGrp.Columns(0).Value).MultSel
-                Case 1 : iFunc = pub_Gc(grdGcGrpSz.Columns(0).Value).MultSel
-                Case 2 : iFunc = pub_Gc(grdGcGrpPan.Columns(0).Value).MultSel
+                Case 0 : sMultSel = pub_Gc(grdGcGrp.Columns(0).Value).MultSel
+                Case 1 : sMultSel = pub_Gc(grdGcGrpSz.Columns(0).Value).MultSel
+                Case 2 : sMultSel = pub_Gc(grdGcGrpPan.Columns(0).Value).MultSel
             End Select
 
             ' MultSel "1" toggles the clicked row. Any other value clears every flag and selects
             ' only the clicked row.
-            If iFunc = "1" Then
+            If sMultSel = "1" Then
                 If grdSel.Item(rowIndex, 2) = "0" Then
                     grdSel.Item(rowIndex, 2) = "1"
                 Else
@@ -290,7 +290,7 @@ Partial Public Class ucGcGrp
             End If
             ' Auto-save happens only for single-selection codes, with cmdAuto tagged "Y" and
             ' grdYItem hidden. It uses "N" while Save and Next is enabled and "S" otherwise.
-            If iFunc = "0" And cmdAuto.Tag = "Y" Then
+            If sMultSel = "0" And cmdAuto.Tag = "Y" Then
                 If grdYItem.Visible = False Then
                     If cmdSaveNext.Enabled = True Then
                         cmdSave_Code("N")
