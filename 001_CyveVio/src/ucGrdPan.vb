@@ -198,15 +198,15 @@ Public Class ucGrdPan
         grdPan.Columns(co_grdPan_Ref).Caption = lngReturnTxt(My.Settings.Lng, 454, pcn)
         ' Need to lock the panel ref column so that when the diagram is hit it flags an error and calls
         ' the diagram with the Id of the Panel.
-        grdPan.Splits(0).DisplayColumns(1).Locked = True
-        grdPan.Splits(0).DisplayColumns(1).AllowFocus = False
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Ref).Locked = True
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Ref).AllowFocus = False
         ' Widths set here are recalculated later by grdPan_ColResize.
-        grdPan.Splits(0).DisplayColumns(1).Width = 70
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Ref).Width = 70
         ' Descr
         grdPan.Columns(co_grdPan_Descr).Caption = lngReturnTxt(My.Settings.Lng, 213, pcn)
         ' Need to lock the description column so that it is not editable
-        grdPan.Splits(0).DisplayColumns(2).Locked = True
-        grdPan.Splits(0).DisplayColumns(2).AllowFocus = False
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Descr).Locked = True
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Descr).AllowFocus = False
         ' Split
         grdPan.Columns(co_grdPan_Split).Caption = lngReturnTxt(My.Settings.Lng, 108, pcn)
         grdPan.Columns(co_grdPan_Split).ValueItems.Presentation = PresentationEnum.CheckBox
@@ -223,31 +223,31 @@ Public Class ucGrdPan
         grdPan.Columns(co_grdPan_Identical).Caption = lngReturnTxt(My.Settings.Lng, 456, pcn)
         grdPan.Columns(co_grdPan_Identical).DropDown = cboIdto
         grdPan.Columns(co_grdPan_Identical).ValueItems.Translate = True
-        grdPan.Splits(0).DisplayColumns(5).AutoComplete = True
-        grdPan.Splits(0).DisplayColumns(5).Width = 70
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Identical).AutoComplete = True
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Identical).Width = 70
         ' PanStart
         grdPan.Columns(co_grdPan_PanStart).Caption = lngReturnTxt(My.Settings.Lng, 457, pcn)
         grdPan.Columns(co_grdPan_PanStart).DropDown = cboPanStart
         grdPan.Columns(co_grdPan_PanStart).ValueItems.Translate = True
-        grdPan.Splits(0).DisplayColumns(6).AutoComplete = True
-        grdPan.Splits(0).DisplayColumns(6).Width = 70
+        grdPan.Splits(0).DisplayColumns(co_grdPan_PanStart).AutoComplete = True
+        grdPan.Splits(0).DisplayColumns(co_grdPan_PanStart).Width = 70
         ' Route
         grdPan.Columns(co_grdPan_Route).Caption = lngReturnTxt(My.Settings.Lng, 458, pcn)
         grdPan.Columns(co_grdPan_Route).DropDown = cboRoute
         grdPan.Columns(co_grdPan_Route).ValueItems.Translate = True
-        grdPan.Splits(0).DisplayColumns(7).AutoComplete = True
-        grdPan.Splits(0).DisplayColumns(7).Width = 70
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Route).AutoComplete = True
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Route).Width = 70
         ' Gauge
         grdPan.Columns(co_grdPan_Gauge).Caption = lngReturnTxt(My.Settings.Lng, 242, pcn)
         grdPan.Columns(co_grdPan_Gauge).DropDown = cboGa
         grdPan.Columns(co_grdPan_Gauge).ValueItems.Translate = True
-        grdPan.Splits(0).DisplayColumns(8).AutoComplete = True
-        grdPan.Splits(0).DisplayColumns(8).Width = 70
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Gauge).AutoComplete = True
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Gauge).Width = 70
         ' TopStitchRef
         grdPan.Columns(co_grdPan_FbRef).Caption = lngReturnTxt(My.Settings.Lng, 27, pcn)
         grdPan.Columns(co_grdPan_FbRef).DropDown = cboFbOver
         grdPan.Columns(co_grdPan_FbRef).ValueItems.Translate = True
-        grdPan.Splits(0).DisplayColumns(9).AutoComplete = True
+        grdPan.Splits(0).DisplayColumns(co_grdPan_FbRef).AutoComplete = True
         ' TopStitchOver
         grdPan.Columns(co_grdPan_FbDescrOver).Caption = lngReturnTxt(My.Settings.Lng, 459, pcn)
         grdPan.Columns(co_grdPan_FbDescrOver).ValueItems.Presentation = PresentationEnum.CheckBox
@@ -294,18 +294,18 @@ Public Class ucGrdPan
                 For iRowNo = 0 To UBound(pub_ValidPan)
                     If pub_ValidPan(iRowNo).sRef = cut(i) Then
                         ' Add the panel
-                        grdPan.Item(grdPan.RowCount - 1, 0) = pub_ValidPan(iRowNo).iGcItemID
-                        grdPan.Item(grdPan.RowCount - 1, 1) = pub_ValidPan(iRowNo).sRef
-                        grdPan.Item(grdPan.RowCount - 1, 2) = pub_ValidPan(iRowNo).sDescr
+                        grdPan.Item(grdPan.RowCount - 1, co_grdPan_Id) = pub_ValidPan(iRowNo).iGcItemID
+                        grdPan.Item(grdPan.RowCount - 1, co_grdPan_Ref) = pub_ValidPan(iRowNo).sRef
+                        grdPan.Item(grdPan.RowCount - 1, co_grdPan_Descr) = pub_ValidPan(iRowNo).sDescr
                         Exit For
                     End If
                 Next
-                grdPan.Item(grdPan.RowCount - 1, 4) = cut(i + 1)
+                grdPan.Item(grdPan.RowCount - 1, co_grdPan_Needs) = cut(i + 1)
 
                 If cut(i + 2) = "Y" Then
-                    grdPan.Item(grdPan.RowCount - 1, 3) = 1
+                    grdPan.Item(grdPan.RowCount - 1, co_grdPan_Split) = 1
                 Else
-                    grdPan.Item(grdPan.RowCount - 1, 3) = 0
+                    grdPan.Item(grdPan.RowCount - 1, co_grdPan_Split) = 0
                 End If
             Next
             cboIdTo_ReLoad()
@@ -477,7 +477,7 @@ Public Class ucGrdPan
         Dim bReturn As Boolean = False
 
         If iRow <> -1 Then
-            If grdPan.Item(iRow, 3).ToString.Trim = "True" Then
+            If grdPan.Item(iRow, co_grdPan_Split).ToString.Trim = "True" Then
                 bReturn = True
             End If
         Else
@@ -504,10 +504,10 @@ Public Class ucGrdPan
         Dim iRowNo As Integer
 
         For i As Integer = 0 To grdPan.RowCount - 1
-            If grdPan.Item(i, 1).ToString.Trim <> "" Then
+            If grdPan.Item(i, co_grdPan_Ref).ToString.Trim <> "" Then
                 If sLine <> "" Then sLine = sLine & ";"
-                sLine = sLine & grdPan.Item(i, 1).ToString.Trim & ";"
-                sLine = sLine & grdPan.Item(i, 2).ToString.Trim & ";"
+                sLine = sLine & grdPan.Item(i, co_grdPan_Ref).ToString.Trim & ";"
+                sLine = sLine & grdPan.Item(i, co_grdPan_Descr).ToString.Trim & ";"
                 ' The array contains the FbID's so the fb Ref needs to be converted into it's I.D.
                 If grdPan.Item(i, co_grdPan_FbRef).ToString.Trim <> "" Then
                     iRowNo = struc_FbBasic_iItemPos("sRef;" & grdPan.Item(i, co_grdPan_FbRef).ToString.Trim, pub_ValidFb)
@@ -534,9 +534,9 @@ Public Class ucGrdPan
         Dim sReturn As String = ""
 
         For i As Integer = 0 To grdPan.RowCount - 1
-            If grdPan.Item(i, 1).ToString.Trim <> "" Then
+            If grdPan.Item(i, co_grdPan_Ref).ToString.Trim <> "" Then
                 If sReturn <> "" Then sReturn = sReturn & ";"
-                sReturn = sReturn & grdPan.Item(i, 1).ToString.Trim
+                sReturn = sReturn & grdPan.Item(i, co_grdPan_Ref).ToString.Trim
             End If
         Next
 
@@ -693,8 +693,8 @@ Public Class ucGrdPan
 
         sLine = ""
 
-        If grdPan.Item(iLine, 0).ToString.Trim <> "" Then
-            sLine = sLine & grdPan.Item(iLine, 0).ToString.Trim & ";"
+        If grdPan.Item(iLine, co_grdPan_Id).ToString.Trim <> "" Then
+            sLine = sLine & grdPan.Item(iLine, co_grdPan_Id).ToString.Trim & ";"
 
             ' Next convert the fb ref into an i.d.
             If grdPan.Item(iLine, co_grdPan_FbRef).ToString.Trim <> "" Then
@@ -871,8 +871,8 @@ Public Class ucGrdPan
         Dim iPos As Integer
 
         For iLoop As Integer = 0 To grdPan.RowCount - 1
-            If grdPan.Item(iLoop, 1).ToString.Trim = sPanRef Then
-                If grdPan.Item(iLoop, 5).ToString.Trim = "" Then
+            If grdPan.Item(iLoop, co_grdPan_Ref).ToString.Trim = sPanRef Then
+                If grdPan.Item(iLoop, co_grdPan_Identical).ToString.Trim = "" Then
                     Exit For
                 Else
                     iPos = struc_GcItem_iItemPos("sDescr;" & grdPan.Item(iLoop, co_grdPan_Identical).ToString.Trim & ";", pub_ValidPan)
@@ -1162,15 +1162,15 @@ Public Class ucGrdPan
                         e.Cancel = True
                     Else
                         ' Find the row it is on
-                        iPos = struc_GcItem_iItemPos("sRef;" & grdPan.Columns(5).Value.ToString.Trim.ToUpper & ";", pub_ValidPan)
+                        iPos = struc_GcItem_iItemPos("sRef;" & grdPan.Columns(co_grdPan_Identical).Value.ToString.Trim.ToUpper & ";", pub_ValidPan)
                         If iPos = -1 Then
-                            iPos = struc_GcItem_iItemPos("sDescr;" & grdPan.Columns(5).Value.ToString.Trim & ";", pub_ValidPan)
+                            iPos = struc_GcItem_iItemPos("sDescr;" & grdPan.Columns(co_grdPan_Identical).Value.ToString.Trim & ";", pub_ValidPan)
                         End If
 
                         If iPos = -1 Then
                             e.Cancel = True
                         Else
-                            grdPan.Columns(5).Value = pub_ValidPan(iPos).sDescr
+                            grdPan.Columns(co_grdPan_Identical).Value = pub_ValidPan(iPos).sDescr
                         End If
                     End If
                 End If
@@ -1364,11 +1364,11 @@ Public Class ucGrdPan
     ''' plus 20 padding is 60; with Descr at 100 and a selector of 17, the split is 177.
     ''' </summary>
     Private Sub grdPan_ColResize()
-        grdPan.Splits(0).DisplayColumns(1).AutoSize()
-        grdPan.Splits(0).DisplayColumns(1).Width = grdPan.Splits(0).DisplayColumns(1).Width + 20
-        grdPan.Splits(0).DisplayColumns(2).AutoSize()
-        grdPan.Splits(0).SplitSize = grdPan.Splits(0).DisplayColumns(1).Width + _
-                grdPan.Splits(0).DisplayColumns(2).Width + grdPan.Splits(0).RecordSelectorWidth
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Ref).AutoSize()
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Ref).Width = grdPan.Splits(0).DisplayColumns(co_grdPan_Ref).Width + 20
+        grdPan.Splits(0).DisplayColumns(co_grdPan_Descr).AutoSize()
+        grdPan.Splits(0).SplitSize = grdPan.Splits(0).DisplayColumns(co_grdPan_Ref).Width + _
+                grdPan.Splits(0).DisplayColumns(co_grdPan_Descr).Width + grdPan.Splits(0).RecordSelectorWidth
 
         ' Needs
         grdPan.Splits(1).DisplayColumns(co_grdPan_Needs).AutoSize()
@@ -1404,8 +1404,8 @@ Public Class ucGrdPan
 
         ' Refill with new values
         For i = 0 To grdPan.RowCount - 1
-            If grdPan.Item(i, 1).ToString.Trim <> "" Then
-                cboIdto.AddRow(grdPan.Item(i, 1) + ";" + grdPan.Item(i, 2))
+            If grdPan.Item(i, co_grdPan_Ref).ToString.Trim <> "" Then
+                cboIdto.AddRow(grdPan.Item(i, co_grdPan_Ref) + ";" + grdPan.Item(i, co_grdPan_Descr))
             End If
         Next
 
@@ -1422,7 +1422,7 @@ Public Class ucGrdPan
         grdPan_iGetPanPos = -1
 
         For i = 0 To grdPan.RowCount - 1
-            If (grdPan.Item(i, 1) = sPanRef) Then
+            If (grdPan.Item(i, co_grdPan_Ref) = sPanRef) Then
                 grdPan_iGetPanPos = i
                 Exit For
             End If
@@ -1437,15 +1437,15 @@ Public Class ucGrdPan
     Public Sub grdPan_Rename(ByVal iPanPos As Integer, ByVal sNewRef As String)
         Dim tempObj As Object
 
-        grdPan.Item(iPanPos, 1) = sNewRef
+        grdPan.Item(iPanPos, co_grdPan_Ref) = sNewRef
 
         ' Now change the description to the correct description
         tempObj = struc_GcItem_iItemPos("sRef;" & sNewRef & ";", pub_ValidPan)
 
         If tempObj = -1 Then
-            grdPan.Item(iPanPos, 2) = ""
+            grdPan.Item(iPanPos, co_grdPan_Descr) = ""
         Else
-            grdPan.Item(iPanPos, 2) = pub_ValidPan(tempObj).sDescr
+            grdPan.Item(iPanPos, co_grdPan_Descr) = pub_ValidPan(tempObj).sDescr
         End If
 
     End Sub
@@ -1480,7 +1480,7 @@ Public Class ucGrdPan
 
                 For j = 0 To UBound(sPan)
                     sRow = Split(sPan(j), "#")
-                    If grdPan.Item(i, 1) = sRow(0) Then
+                    If grdPan.Item(i, co_grdPan_Ref) = sRow(0) Then
                         bPanOK = True
                         Exit For
                     End If
@@ -1502,7 +1502,7 @@ Public Class ucGrdPan
             bPanOK = False
 
             For j = 0 To grdPan.RowCount - 1
-                If grdPan.Item(j, 1) = sRow(0) Then
+                If grdPan.Item(j, co_grdPan_Ref) = sRow(0) Then
                     bPanOK = True
                     Exit For
                 End If
@@ -1536,14 +1536,14 @@ Public Class ucGrdPan
             ' The next line may mean that it loops through the array thrice which is not good, but the size will not
             ' be too large so should not matter.
             ' if there is an error then it is because the number of lines read to move down are incorrect.
-            If grdPan.Item(i, 1) <> sRow(0) Then
+            If grdPan.Item(i, co_grdPan_Ref) <> sRow(0) Then
                 With grdPan
                     'Start moving
                     For j = i To .RowCount - 2
                         ' Rows i and j are swapped through the blank last row, used as scratch
                         ' space, which is why the search stops at RowCount - 2. Example: a grid of
                         ' B, A with the list "A;B" swaps rows 0 and 1 to give A, B.
-                        If .Item(j, 1) = sRow(0) Then
+                        If .Item(j, co_grdPan_Ref) = sRow(0) Then
                             ' We have the row to change so set the first line to the change the replace with the second line
                             For k = 0 To .Columns.Count - 1
                                 .Item(.RowCount - 1, k) = .Item(j, k)
