@@ -393,9 +393,9 @@ Partial Module basFrmTran
         struc_ScKs_Load(";;" & iId.ToString, sRefFilterA, struc_ScKsA, cn)
 
         sSql = "UPDATE ScKs SET "
-        For iPos As Integer = 1 To 20
+        For iPos As Integer = 1 To pub_co_MaxSz
             sSql = sSql & "ScKS.SzId" & iPos.ToString & " = 0"
-            If iPos <> 20 Then sSql = sSql & ", "
+            If iPos <> pub_co_MaxSz Then sSql = sSql & ", "
         Next iPos
         sSql = sSql & " WHERE ScKs.ScKsId = " & iId.ToString & " AND ScKs.GrmCmp = '" & Replace(sGrmCmp, "'", "''") & "'"
 

@@ -510,11 +510,11 @@ Partial Module basStrucCode
         ReDim Preserve strucSCKs(0)
         ' ReDim x(20) gives 21 slots. Columns SzID1 to SzID20 fill indexes 0 to 19 and index 20
         ' stays unused.
-        ReDim strucSCKs(0).sSzID(20)
-        ReDim strucSCKs(0).iSzID(20)
+        ReDim strucSCKs(0).sSzID(pub_co_MaxSz)
+        ReDim strucSCKs(0).iSzID(pub_co_MaxSz)
         ' Throws unless an ScKs row with this ID has GrmCmp 'SC'.
         oRow = oDs.Tables(0).Rows(0)
-        For i = 1 To 20
+        For i = 1 To pub_co_MaxSz
             ' IDs of zero or less are stored as 0 with an empty reference.
             If CInt(oRow("SzID" & i.ToString)) > 0 Then
                 strucSCKs(0).iSzID(i - 1) = CInt(oRow("SzID" & i.ToString))
@@ -629,7 +629,7 @@ Partial Module basStrucCode
             ' Gives -1 when the class is not in strucScScl.
             strucScDtl(iRow).iPos = struc_ScScl_iItemPos("sScl;" & oRow.Item("Scl").ToString.Trim, strucScScl)
 
-            For i = 1 To 20
+            For i = 1 To pub_co_MaxSz
                 strucScDtl(iRow).rValSz(i - 1) = CSng(oRow("ValSz" & i.ToString))
             Next i
             ' ReDim Preserve keeps earlier values, so every optional field is reset before the

@@ -583,9 +583,9 @@ struc_FloKnitDir_iItemPos_Complete:
 
 
         For iTemp_A = ITemp_Reg_First To ITemp_Reg_Last
-            ReDim Preserve strucFloKnitProg(iTemp_A).sLine(300)
+            ReDim Preserve strucFloKnitProg(iTemp_A).sLine(pub_co_FloKnit_MaxLine)
             strucFloKnitProg(iTemp_A).iLinesUsed = -1
-            For ITemp_B = 0 To 300
+            For ITemp_B = 0 To pub_co_FloKnit_MaxLine
                 strucFloKnitProg(iTemp_A).sLine(ITemp_B).iCou = 0
                 strucFloKnitProg(iTemp_A).sLine(ITemp_B).iRep = 0
                 strucFloKnitProg(iTemp_A).bA1 = False
