@@ -294,15 +294,10 @@ Module basGrd
                         grd(r, c) = grd(r + 1, c)
                     Next
                 Next
-                'THE LAST ROW HAS MOVED UP ONE, SO IT IS EMPTIED
-                For c = 0 To grd.Columns.Count - 1
-                    grd(grd.RowCount - 1, c) = ""
+                'STRIP OUT THE EXTRA ROW AT END
+                For i = 0 To grd.Columns.Count - 1
+                    grd(grd.RowCount - 1, i) = ""
                 Next
-            Next
-
-            'STRIP OUT THE EXTRA ROW AT END
-            For i = 0 To grd.Columns.Count - 1
-                grd(grd.RowCount - 1, i) = ""
             Next
 
             grd.SelectedRows.Clear()
@@ -366,15 +361,10 @@ Module basGrd
                         grd(r, c) = grd(r + 1, c)
                     Next
                 Next
-                'THE LAST ROW HAS MOVED UP ONE, SO IT IS EMPTIED
-                For c = 0 To grd.Columns.Count - 1
-                    grd(grd.RowCount - 1, c) = ""
+                'STRIP OUT THE EXTRA ROW AT END
+                For i = 0 To grd.Columns.Count - 1
+                    grd(grd.RowCount - 1, i) = ""
                 Next
-            Next
-
-            'STRIP OUT THE EXTRA ROW AT END
-            For i = 0 To grd.Columns.Count - 1
-                grd(grd.RowCount - 1, i) = ""
             Next
 
             grd.SelectedRows.Clear()
