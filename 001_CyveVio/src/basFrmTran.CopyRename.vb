@@ -187,7 +187,6 @@ Partial Module basFrmTran
         cmd.Parameters.AddWithValue("@PrevRef", sOldRef.ToString.Trim)
         cmd.Parameters.AddWithValue("@Descr", "Copied from " & sOldRef.ToString.Trim)
         rs = cmd.ExecuteReader
-        rs.Close()
 
         rs.Close()
         Return iNewScId
@@ -401,7 +400,6 @@ Partial Module basFrmTran
         cmd.Parameters.AddWithValue("@PrevRef", sOldRef.ToString.Trim)
         cmd.Parameters.AddWithValue("@Descr", "Copied from " & sOldRef.ToString.Trim)
         rs = cmd.ExecuteReader
-        rs.Close()
 
         rs.Close()
         Return iNewKsId

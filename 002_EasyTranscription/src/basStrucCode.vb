@@ -264,9 +264,6 @@ Module basStrucCode
 
                     'Multiple skip interval
                     strucSettingsPeddle(2).rMultipleSkipInterval = objStreamReader.ReadLine()
-
-                    'Close file
-                    objStreamReader.Close()
                 End If
             Finally
                 objStreamReader.Close()
