@@ -167,6 +167,7 @@ Partial Public Class ucGcGrp
                 ' search moves to the nearest visible grid before it. If none is visible, bGotWk
                 ' is cleared.
                 If bGotWk Then
+                    iRow1 = -1 : iPanRow1 = -1 : iSzRow1 = -1
                     If pub_iGrdForSel = 1 Then
                         If grdGcGrpPan.Visible Then
                             iPanRow1 = grdGcGrpPan.RowCount - 1
@@ -235,8 +236,10 @@ Partial Public Class ucGcGrp
                     End If
                 End If
                 ' Going forward, the order is main, then panel, then size, and the search starts
-                ' at row 0 of the next visible grid.
+                ' at row 0 of the next visible grid. The run-out grid's row still belongs to the
+                ' current characteristic, so it is dropped first.
                 If bGotWk Then
+                    iRow1 = -1 : iPanRow1 = -1 : iSzRow1 = -1
                     If pub_iGrdForSel = 0 Then
                         If grdGcGrpPan.Visible Then
                             iPanRow1 = 0

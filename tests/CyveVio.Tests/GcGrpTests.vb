@@ -108,6 +108,23 @@ Public Class GcGrpTests
         Assert.That(uc.grdTxt(0, 0), [Is].EqualTo("typed"))
     End Sub
 
+    ' A characteristic of two rows that ends the main grid has no next one to save and go to, as
+    ' from its last row; the one before it is offered.
+    <Test>
+    Public Sub TwoRowsEndingTheMainGrid_OfferNoNextCharacteristic()
+        StartDb.Exec(frm.cn, "UPDATE GcGrp SET Seq = 9 WHERE GcID = 21")
+        frm.Close()
+        frm = StartDb.NewMain()
+        uc = StartDb.OnTab(frm.ucGcGrp1)
+        Open(uc.grdGcGrp, 2)
+        ClickCell(uc.grdSel, 0, 1, 0)
+        ClickCell(uc.grdSel, 2, 1, 0)
+        uc.cmdSave.PerformClick()
+        Assert.That(GrdUser.Cells(uc.grdGcGrp, 2), [Is].EqualTo({"Note", "Washable", "Colour", "Colour"}))
+        Open(uc.grdGcGrp, 2)
+        Assert.That({uc.cmdSavePrev.Enabled, uc.cmdSaveNext.Enabled}, [Is].EqualTo({True, False}))
+    End Sub
+
     ' Job 2: with Auto-advance off a pick stays open; Clear unticks; Cancel keeps the old value.
     <Test>
     Public Sub AutoAdvanceOff_Clear_Cancel_KeepTheValue()
