@@ -662,12 +662,14 @@ NextGDDatMerge:
                     cmd.Parameters.AddWithValue("Type", sType)
                     cmd.Parameters.AddWithValue("Line", iLine.ToString)
                     cmd.Parameters.AddWithValue("Info", sSave)
+                    drTmp.Close()
                     drTmp = cmd.ExecuteReader()
 
                 Loop While sInf <> ""
 
             End If
         Next
+        drTmp.Close()
     End Sub
 
 End Class

@@ -456,6 +456,7 @@ Public Class ucGrdPan
                 cmd.Parameters.AddWithValue("@NumPan", cut(3))
                 cmd.Parameters.AddWithValue("@Split", cut(4))
                 cmd.Parameters.AddWithValue("@PanStart", cut(6))
+                dtrPanRef.Close()
                 dtrPanRef = cmd.ExecuteReader()
             End If
         Next

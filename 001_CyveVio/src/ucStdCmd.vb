@@ -98,6 +98,7 @@ Public Class ucStdCmd
             While dr.Read
                 iAreaID = dr(0)        'AreaID
             End While
+            dr.Close()
             sSql = "SELECT GcItem.MK6Info " & _
                    "FROM GcItem " & _
                    "WHERE GcItem.Ref = ?" & " AND GcItem.GcID = " & iAreaID.ToString
@@ -111,6 +112,7 @@ Public Class ucStdCmd
             End While
 
         End If
+        dr.Close()
         '++++++++++++++++++++++++++++++++++++
 
         'use section, general
