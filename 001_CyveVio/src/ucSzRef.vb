@@ -286,7 +286,8 @@ Public Class ucSzRef
     Private Sub cmdInsBelow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdInsBelow.Click
         Dim i, k As Integer
 
-        If grdSz.Columns(0).Value.ToString <> "" Then
+        ' The last of the fixed rows has no row below it, so nothing is inserted there.
+        If grdSz.Columns(0).Value.ToString <> "" And grdSz.Row < grdSz.RowCount - 1 Then
             ' This is the same bottom-up shift as inserting above, and it includes the current
             ' row. Clearing the row below afterwards leaves the current row in place with a blank
             ' row under it.
