@@ -488,7 +488,8 @@ Public Class frmMain
 
         ' Seconds become a Date only for formatting. Under an hour, "m:ss" is used, so 125 s shows
         ' as 2:05; otherwise "h:mm:ss", so 3725 s shows as 1:02:05.
-        Dim tspTotalTimer As TimeSpan = TimeSpan.FromSeconds(AxWindowsMediaPlayer1.currentMedia.duration)
+        ' Before any file is loaded there is no current media, and the total shows as 0.
+        Dim tspTotalTimer As TimeSpan = TimeSpan.FromSeconds(If(AxWindowsMediaPlayer1.currentMedia Is Nothing, 0, AxWindowsMediaPlayer1.currentMedia.duration))
         dTotalTimer = New Date(tspTotalTimer.Ticks)
         dCurrentTimer = New Date(TimeSpan.FromSeconds(AxWindowsMediaPlayer1.Ctlcontrols.currentPosition).Ticks)
 
@@ -1358,7 +1359,7 @@ Public Class frmMain
 
     ''' <summary>
     ''' Completion callback of BeginRead. It runs on the thread that finishes the read, not through
-    ''' a timer's SynchronizingObject, and it updates the player directly.
+    ''' a timer's SynchronizingObject, so it hands the report to the window's thread.
     ''' </summary>
     Private Sub GetInputReportData(ByVal ar As IAsyncResult)
 
@@ -1391,58 +1392,62 @@ Public Class frmMain
 
                 Next
 
-                ' Each report is the whole pedal state. Any pattern other than the three
-                ' single-pedal values, including all bytes zero, takes the release branch.
-                Select Case sTemp
-                    Case "0100"
+                ' The report is handled on the window's thread, where the timers' handlers also
+                ' read and change the pedal flags and count.
+                BeginInvoke(Sub()
+                    ' Each report is the whole pedal state. Any pattern other than the three
+                    ' single-pedal values, including all bytes zero, takes the release branch.
+                    Select Case sTemp
+                        Case "0100"
 
-                        ' This mirrors a backward hotkey press. The direction flags and a zero
-                        ' count let hid_skipcontrol and the release branch share the hold logic of
-                        ' the keyboard path. Playback runs while the pedal is down.
-                        pub_bForward = False
-                        pub_bBack = True
-                        AxWindowsMediaPlayer1.Ctlcontrols.play()
-                        pub_tKeyDownStart = Now
-                        pub_iTimerCount = 0
-                        tmrHID_SkipControl.Start()
-
-
-
-                    Case "0200"
-                        AxWindowsMediaPlayer1.Ctlcontrols.play()
-                    Case "0400"
-
-                        pub_bForward = True
-                        pub_bBack = False
-                        AxWindowsMediaPlayer1.Ctlcontrols.play()
-                        pub_tKeyDownStart = Now
-                        pub_iTimerCount = 0
-                        tmrHID_SkipControl.Start()
-
-                    ' On release, playback pauses. A count still at 0 means the skip timer never
-                    ' fired, so the press counts as a tap and one rSingleSkip jump is made.
-                    Case Else
-                        AxWindowsMediaPlayer1.Ctlcontrols.pause()
-                        If pub_bForward = True Then
-                            tmrHID_SkipControl.Stop()
-
+                            ' This mirrors a backward hotkey press. The direction flags and a zero
+                            ' count let hid_skipcontrol and the release branch share the hold logic of
+                            ' the keyboard path. Playback runs while the pedal is down.
                             pub_bForward = False
-                            If pub_iTimerCount = 0 Then
-                                AxWindowsMediaPlayer1.Ctlcontrols.currentPosition =
-                                            AxWindowsMediaPlayer1.Ctlcontrols.currentPosition + pub_SettingsPeddle(2).rSingleSkip
-                            End If
-                        ElseIf pub_bBack = True Then
-                            tmrHID_SkipControl.Stop()
+                            pub_bBack = True
+                            AxWindowsMediaPlayer1.Ctlcontrols.play()
+                            pub_tKeyDownStart = Now
+                            pub_iTimerCount = 0
+                            tmrHID_SkipControl.Start()
 
+
+
+                        Case "0200"
+                            AxWindowsMediaPlayer1.Ctlcontrols.play()
+                        Case "0400"
+
+                            pub_bForward = True
                             pub_bBack = False
-                            If pub_iTimerCount = 0 Then
-                                AxWindowsMediaPlayer1.Ctlcontrols.currentPosition =
-                                                AxWindowsMediaPlayer1.Ctlcontrols.currentPosition - pub_SettingsPeddle(1).rSingleSkip
+                            AxWindowsMediaPlayer1.Ctlcontrols.play()
+                            pub_tKeyDownStart = Now
+                            pub_iTimerCount = 0
+                            tmrHID_SkipControl.Start()
+
+                        ' On release, playback pauses. A count still at 0 means the skip timer never
+                        ' fired, so the press counts as a tap and one rSingleSkip jump is made.
+                        Case Else
+                            AxWindowsMediaPlayer1.Ctlcontrols.pause()
+                            If pub_bForward = True Then
+                                tmrHID_SkipControl.Stop()
+
+                                pub_bForward = False
+                                If pub_iTimerCount = 0 Then
+                                    AxWindowsMediaPlayer1.Ctlcontrols.currentPosition =
+                                                AxWindowsMediaPlayer1.Ctlcontrols.currentPosition + pub_SettingsPeddle(2).rSingleSkip
+                                End If
+                            ElseIf pub_bBack = True Then
+                                tmrHID_SkipControl.Stop()
+
+                                pub_bBack = False
+                                If pub_iTimerCount = 0 Then
+                                    AxWindowsMediaPlayer1.Ctlcontrols.currentPosition =
+                                                    AxWindowsMediaPlayer1.Ctlcontrols.currentPosition - pub_SettingsPeddle(1).rSingleSkip
+                                End If
                             End If
-                        End If
 
 
-                End Select
+                    End Select
+                End Sub)
 
             End If
 
@@ -1451,8 +1456,9 @@ Public Class frmMain
 
         Catch ex As Exception
 
+            ' No caller is left to catch an error on the thread that finished the read, so it is
+            ' only shown. The read timeout is still running and closes the device.
             Hid.DisplayException(Name, ex)
-            Throw
 
         End Try
     End Sub

@@ -38,13 +38,17 @@ Public Class PedalTests
         Return GetType(frmMain).GetField(sName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main)
     End Function
 
-    ''' <summary>Calls a timer handler of frmMain, then gives its read up to 1 s to finish.</summary>
+    ''' <summary>
+    ''' Calls a timer handler of frmMain, then gives its read up to 1 s to finish and the window
+    ''' the report that the read handed it.
+    ''' </summary>
     Private Shared Sub Tick(ByVal main As frmMain, ByVal sHandler As String)
         GetType(frmMain).GetMethod(sHandler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, New Object() {Nothing, Nothing})
         Dim sw As Stopwatch = Stopwatch.StartNew
         Do While CBool(Field(main, "transferInProgress")) And sw.ElapsedMilliseconds < 1000
             Threading.Thread.Sleep(10)
         Loop
+        Application.DoEvents()
     End Sub
 
     <Test>
