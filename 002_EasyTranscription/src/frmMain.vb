@@ -83,8 +83,8 @@ Public Class frmMain
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' This lets GetInputReportData, which runs on the read-completion thread, touch the player
-        ' and the editor without Windows Forms raising a cross-thread exception.
+        ' Cross-thread checks stay off as before. GetInputReportData, which runs on the
+        ' read-completion thread, hands the pedal's report to this window's thread with BeginInvoke.
         Control.CheckForIllegalCrossThreadCalls = False
         AxWindowsMediaPlayer1.settings.autoStart = False
 
@@ -144,8 +144,8 @@ Public Class frmMain
         tmrReadTimeout.Stop()
 
 
-        ' Repeat timer for a held pedal. Its first tick switches Interval to the configured repeat
-        ' interval.
+        ' Repeat timer for a held pedal. A press sets its first tick to the configured hold time,
+        ' and that tick switches Interval to the configured repeat interval.
         tmrHID_SkipControl = New System.Timers.Timer(500)
         AddHandler tmrHID_SkipControl.Elapsed, AddressOf hid_skipcontrol
         tmrHID_SkipControl.Stop()
@@ -1408,6 +1408,7 @@ Public Class frmMain
                             AxWindowsMediaPlayer1.Ctlcontrols.play()
                             pub_tKeyDownStart = Now
                             pub_iTimerCount = 0
+                            tmrHID_SkipControl.Interval = pub_SettingsPeddle(1).rTimeToMultipleSkip * 1000
                             tmrHID_SkipControl.Start()
 
 
@@ -1421,6 +1422,7 @@ Public Class frmMain
                             AxWindowsMediaPlayer1.Ctlcontrols.play()
                             pub_tKeyDownStart = Now
                             pub_iTimerCount = 0
+                            tmrHID_SkipControl.Interval = pub_SettingsPeddle(2).rTimeToMultipleSkip * 1000
                             tmrHID_SkipControl.Start()
 
                         ' On release, playback pauses. A count still at 0 means the skip timer never
@@ -1457,7 +1459,8 @@ Public Class frmMain
         Catch ex As Exception
 
             ' No caller is left to catch an error on the thread that finished the read, so it is
-            ' only shown. The read timeout is still running and closes the device.
+            ' only shown. When EndRead failed, the read timeout is still running and closes the
+            ' device.
             Hid.DisplayException(Name, ex)
 
         End Try

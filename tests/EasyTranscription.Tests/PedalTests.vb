@@ -107,6 +107,20 @@ Public Class PedalTests
         Assert.AreEqual("Dear Sir", main.TextControl1.Text)
     End Sub
 
+    ' With "Pressed For More Than" at 2 s, a back press released after 1.2 s is a tap: one single
+    ' skip of 5 s and no repeat of 10 s.
+    <Test>
+    Public Sub APressShorterThanTheSetHoldTimeIsATap()
+        Dim main As frmMain = Start("IN-USB-2", "000100", "000000 1200")
+        CType(Field(main, "pub_SettingsPeddle"), basStruc.struc_Settings_Peddle())(1).rTimeToMultipleSkip = 2
+        main.AxWindowsMediaPlayer1.Ctlcontrols.currentPosition = 30
+
+        Tick(main, "OnDataCollect")
+        Tick(main, "OnDataCollect")
+        Pump(Function() main.AxWindowsMediaPlayer1.playState <> WMPLib.WMPPlayState.wmppsPlaying, 2000)
+        Assert.AreEqual(30 + 1.2 - 5, main.AxWindowsMediaPlayer1.Ctlcontrols.currentPosition, 1)
+    End Sub
+
     <Test>
     Public Sub AReleaseSixSecondsAfterPlayReachesThePlayerThroughTheReadTimeout()
         Dim main As frmMain = Start("IN-USB-2", "000200", "000000 6000")
